@@ -1,0 +1,57 @@
+Partial Public Class InteropToolStripControl
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents FileNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FileSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Find As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GoToSubtitle As System.Windows.Forms.ToolStripButton
+    Friend WithEvents QuickView As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Notebook As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Converter As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FileExport As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents Proof As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Waveform As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AdobeEncoreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AppleITunesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AvidNitrisToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DVDAndBlurayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FinalCutProToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FlashXMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpruceMaestroToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SubRipToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DigitalCinemaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WindowsMediaPlayerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents YouTubeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AllExportFormatsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileOpen As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FileBackups As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents SetBackupOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileSaveAs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents syncvideotosubs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DisplaySettings As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents VideoFormat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PAL720X57643ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NTSC720X48043ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ULTECH720X512ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HD1280X720ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HD1920X1080ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents KFlat1998X1080ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KScope2048X858ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PAL720X57654ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NTSC720X48064ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DisplayFont As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LoadPresets As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BatchExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WebVTTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,53 @@
+Partial Class InteropToolStripControl
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ProfileButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ProfileSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProfileDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProfileProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileClean As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents FileImport As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents SpruceMaestroToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SubRipToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WebVTTToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents YouTubeToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AllImportFormatsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EnableBackups As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenBackupFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ProfileImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProfileExport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Checks As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ChooseChecksToRunToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckPunctuation As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents PunctuationRulesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddOrRemoveButtonsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DefaultLayoutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileSaveAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmClean As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmBackups As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmImport As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmExport As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmProfile As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmChecks As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmPunctuation As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmDisplay As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents CleanFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmFiles As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents VideoAspectRatio As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents aspect43 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents aspect169 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents aspect185 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents aspect239 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents aspectNone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents KFlat3996X2160ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KScope1714X4096ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NetflixToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SCCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

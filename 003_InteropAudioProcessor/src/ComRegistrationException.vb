@@ -1,0 +1,18 @@
+''' <summary>
+''' Serializable so the exception can cross application domain boundaries.
+''' </summary>
+<Serializable()> _
+Public Class ComRegistrationException
+    Inherits Exception
+
+    Public Sub New()
+
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the underlying failure as the inner exception.
+    ''' </summary>
+    Public Sub New(ByVal message As String, ByVal inner As Exception)
+        MyBase.New(message, inner)
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class InteropSubtitleHolder
+    Inherits System.Windows.Forms.UserControl
+
+End Class

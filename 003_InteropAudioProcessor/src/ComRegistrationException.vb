@@ -1,3 +1,5 @@
+Namespace Global.Microsoft.InteropFormTools
+
 ''' <summary>
 ''' Serializable so the exception can cross application domain boundaries.
 ''' </summary>
@@ -16,3 +18,6 @@ Public Class ComRegistrationException
         MyBase.New(message, inner)
     End Sub
 End Class
+
+
+End Namespace

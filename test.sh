@@ -1,0 +1,10 @@
+#!/usr/bin/env bash
+# Installs what the build and the tests need, builds the whole solution, and runs every test
+# under Mono and Xvfb. The xunit runner's closing "Total: ..." line is the result.
+set -euo pipefail
+cd "$(dirname "$0")"
+. ./setup.sh
+dotnet build InteropControls.sln -nologo -v q
+runner=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe
+cd tests/bin/Debug/net48
+xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" ControlTests.dll "$@"

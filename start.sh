@@ -4,7 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 . ./setup.sh
-dotnet build examples/ControlHost/ControlHost.vbproj -nologo -v q
+dotnet build examples/ControlHost/ControlHost.vbproj -nologo -v q -clp:ErrorsOnly
 cd examples/ControlHost/bin/Debug/net48
 if [ -n "${DISPLAY:-}" ]; then exec mono ControlHost.exe "$@"; fi
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono ControlHost.exe "$@"

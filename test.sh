@@ -4,7 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 . ./setup.sh
-dotnet build InteropControls.sln -nologo -v q
+dotnet build InteropControls.sln -nologo -v q -clp:ErrorsOnly
 runner=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48)/xunit.console.exe
 cd tests/bin/Debug/net48
 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" ControlTests.dll "$@"

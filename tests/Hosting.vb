@@ -24,9 +24,12 @@ Friend Module Hosting
         Next
     End Sub
 
-    ''' <summary>A designer field of the control, such as RichTextBox1.</summary>
+    ''' <summary>A designer field of the control, such as RichTextBox1 (WithEvents makes it a property).</summary>
     Function Child(Of T)(ByVal ctl As Object, ByVal name As String) As T
-        Return CType(ctl.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase).GetValue(ctl), T)
+        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim p As PropertyInfo = ctl.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return CType(p.GetValue(ctl), T)
+        Return CType(ctl.GetType().GetField(name, flags).GetValue(ctl), T)
     End Function
 
     ''' <summary>Raises a protected On… method of a child control, as its window would.</summary>

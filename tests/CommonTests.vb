@@ -9,6 +9,7 @@ Public Class CommonTests
         Get
             Return {New Object() {GetType(InteropRichTextBox.InteropRichTextBox)},
                     New Object() {GetType(InteropListViewControl.InteropListViewControl)},
+                    New Object() {GetType(InteropBitmapRender.InteropBitmapRender)},
                     New Object() {GetType(InteropReportToolbar.InteropReportToolbar)}}
         End Get
     End Property

@@ -39,7 +39,7 @@ Partial Public Class InteropBitmapRender
     Private m_imageHeight As Integer
     Private m_fileExtension As String = ".png"
     Private m_imageFormat As ImageFormat = ImageFormat.Png
-    Private m_bitDepth As PixelFormat = PixelFormat.Format32bppArgb
+    Private m_bitDepth As Integer = 32
     Private m_subtitleText As String = ""
     Private m_fontName As String = "Arial"
     Private m_fontSizePixels As Integer = 32
@@ -724,6 +724,7 @@ Partial Public Class InteropBitmapRender
         Dim bitmapName As String
         Dim m_Bitmap As Bitmap = param(0)
         bitmapName = CType(param(1), String)
+        m_Bitmap.Save(bitmapName, m_imageFormat)
         m_Bitmap.Dispose()
     End Sub
     Public Sub SaveBlankBitmapAs(ByVal bitmapName As String)
@@ -769,6 +770,7 @@ Partial Public Class InteropBitmapRender
         Dim bitmapName As String
         Dim m_Bitmap As Bitmap = param(0)
         bitmapName = CType(param(1), String)
+        m_Bitmap.Save(bitmapName, m_imageFormat)
         m_Bitmap.Dispose()
     End Sub
     Public Sub DrawBitmap(Optional ByRef xPos As Integer = 0, Optional ByRef yPos As Integer = 0, Optional ByRef outputWidth As Integer = 0, Optional ByRef outputHeight As Integer = 0, Optional ByVal IsItalic As Boolean = False, Optional ByVal rowNumber As Integer = 0, Optional ByVal ColorString As String = "00000000000")

@@ -50,6 +50,18 @@ Module Program
         AddHandler list.MouseDown, Sub() Say("005 MouseDown")
         Site(tabs, list, "005 List view")
 
+        Dim render As New InteropBitmapRender.InteropBitmapRender()
+        render.ImageWidth = 720
+        render.ImageHeight = 400
+        render.BoldCharLeft = "{"
+        render.BoldCharRight = "}"
+        render.SubtitleText = "A <sample> {frame}" & vbCrLf & "in " & ChrW(3) & "two rows"
+        render.DrawBitmap(ColorString:="60")
+        render.PreviewBitmap()
+        AddHandler render.Click, Sub() Say("006 Click")
+        AddHandler render.DblClick, Sub() Say("006 DblClick")
+        Site(tabs, render, "006 Bitmap render")
+
         Dim report As New InteropReportToolbar.InteropReportToolbar()
         AddHandler report.ButtonClicked, Sub(name As String) Say("007 ButtonClicked: " & name)
         Site(tabs, report, "007 Report toolbar")

@@ -8,6 +8,7 @@ Public Class CommonTests
     Public Shared ReadOnly Property Controls As IEnumerable(Of Object())
         Get
             Return {New Object() {GetType(InteropRichTextBox.InteropRichTextBox)},
+                    New Object() {GetType(InteropAudioProcessor.InteropAudioLevel)},
                     New Object() {GetType(InteropListViewControl.InteropListViewControl)},
                     New Object() {GetType(InteropReportToolbar.InteropReportToolbar)}}
         End Get

@@ -46,6 +46,57 @@ Public Class clsAudioProcessor : Implements IDisposable
         Dim RMSRight As Integer
     End Structure
 
+    Public Sub New(ByVal fileName As String, ByVal audioOnly As Boolean, ByVal frameRate As Single, ByVal worker As BackgroundWorker, ByVal workerArgs As DoWorkEventArgs, ByVal isEnhancedSpeech As Boolean, ByRef errDescription As String, ByRef userDescription As String)
+        'with enhanced speech the levels are extracted in the background and the RMS is kept for the speech search
+        m_isExtractedAudio = isEnhancedSpeech
+        BuildGraph(fileName, audioOnly, frameRate, worker, workerArgs, errDescription, userDescription)
+    End Sub
+
+    Public Sub New(ByVal fileName As String, ByVal audioOnly As Boolean, ByVal frameRate As Single, ByVal worker As BackgroundWorker, ByVal workerArgs As DoWorkEventArgs, ByVal audioStream As Short, ByRef errDescription As String, ByRef userDescription As String)
+        m_isExtractedAudio = False
+        BuildGraph(fileName, audioOnly, frameRate, worker, workerArgs, errDescription, userDescription)
+    End Sub
+
+    'builds the graph that plays the file through the AudioLevel filter; a failure sets failed and the two descriptions
+    Private Sub BuildGraph(ByVal fileName As String, ByVal audioOnly As Boolean, ByVal frameRate As Single, ByVal worker As BackgroundWorker, ByVal workerArgs As DoWorkEventArgs, ByRef errDescription As String, ByRef userDescription As String)
+        m_Worker = worker
+        m_WorkerArgs = workerArgs
+        Me.frameRate = frameRate
+        oneFrame = 1 / frameRate
+        m_audioOnly = audioOnly
+        Try
+            Graph = CType(New FilterGraph(), IFilterGraph2)
+            MediaControl = CType(Graph, IMediaControl)
+            MediaEvent = CType(Graph, IMediaEventEx)
+            MediaSeeking = CType(Graph, IMediaSeeking)
+            MediaPosition = CType(Graph, IMediaPosition)
+            BasicVideo = CType(Graph, IBasicVideo)
+
+            hr = Graph.RenderFile(fileName, Nothing)
+            DsError.ThrowExceptionForHR(hr)
+            If audioOnly Then
+                'take the video branch out, if the file has one, so that only the audio runs
+                Dim videoRenderer As IBaseFilter = Nothing
+                If Graph.FindFilterByName("Video Renderer", videoRenderer) = 0 Then
+                    filterChain = CType(Graph, IFilterChain)
+                    hr = filterChain.RemoveChain(videoRenderer, videoRenderer)
+                    DsError.ThrowExceptionForHR(hr)
+                End If
+            End If
+
+            AudioLevel = CreateObject("AudioLevelLib.AudioLevelFilter")
+            AudioLevel.InsertInGraph(Graph)
+
+            AverageTimePerFrame = GetAvgTimePerFrame()
+            ReDim audioFrame(GetTotalFrames() - 1)
+            ReDim audioIntegerData(GetTotalFrames() - 1)
+        Catch ex As Exception
+            failed = True
+            errDescription = ex.Message
+            userDescription = "The audio of " + fileName + " could not be read."
+        End Try
+    End Sub
+
     Public Sub Start()
         m_Duration = GetDuration()
         If m_isExtractedAudio Then
@@ -141,8 +192,11 @@ Public Class clsAudioProcessor : Implements IDisposable
 
         If Not Me.Graph Is Nothing Then
             ' Graph is the only field passed to ReleaseComObject. The other interfaces are only
-            ' set to Nothing.
-            Marshal.ReleaseComObject(Me.Graph)
+            ' set to Nothing. A graph that is no COM object (the stand-in under Mono) has nothing
+            ' to release.
+            If Marshal.IsComObject(Me.Graph) Then
+                Marshal.ReleaseComObject(Me.Graph)
+            End If
             Me.Graph = Nothing
         End If
 

@@ -35,6 +35,10 @@ namespace AudioLevelLib {
             this.m_ConnectionPoint = ((global::System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
             this.m_aEventSinkHelpers = new global::System.Collections.ArrayList();
         }
+        event global::AudioLevelLib._IAudioEvents_OnFrameEventHandler global::AudioLevelLib._IAudioEvents_Event.OnFrame {
+            add { this.add_OnFrame(value); }
+            remove { this.remove_OnFrame(value); }
+        }
         public void add_OnFrame (global::AudioLevelLib._IAudioEvents_OnFrameEventHandler handler) {
             // Locking on this makes add and remove run one at a time. Advise and Unadvise happen
             // inside the lock.
@@ -98,8 +102,33 @@ namespace AudioLevelLib {
         public _IAudioEvents_EventProvider (object container) {
             this.m_ConnectionPointContainer = ((global::System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(container));
         }
+        /// <summary>
+        /// Unadvises every sink still listed and releases the connection point. Dispose runs it
+        /// at once; otherwise the finalizer does.
+        /// </summary>
+        private void UnadviseAll () {
+            global::System.Threading.Monitor.Enter(this);
+            try {
+                if ((this.m_ConnectionPoint != null)) {
+                    int count = this.m_aEventSinkHelpers.Count;
+                    for (int index = 0; (index < count); index = (index + 1)) {
+                        global::AudioLevelLib._IAudioEvents_SinkHelper sinkHelper = ((global::AudioLevelLib._IAudioEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
+                        this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    global::System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                }
+            }
+            catch (global::System.Exception) {
+            }
+            finally {
+                global::System.Threading.Monitor.Exit(this);
+            }
+        }
+        ~_IAudioEvents_EventProvider () {
+            this.UnadviseAll();
+        }
         public void Dispose () {
-            this.Finalize();
+            this.UnadviseAll();
             global::System.GC.SuppressFinalize(this);
         }
     }
@@ -111,6 +140,11 @@ namespace AudioLevelLib {
         [global::System.Runtime.InteropServices.DispIdAttribute ( 1 )]
         void InsertInGraph ([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute ( global::System.Runtime.InteropServices.UnmanagedType.IUnknown )] object pGraph);
     }
+    [global::System.Runtime.InteropServices.GuidAttribute ( "26DD0038-8A12-4686-9DBB-61E8C5A7DAF6" )]
+    [global::System.Runtime.InteropServices.CoClassAttribute ( typeof(global::AudioLevelLib.AudioLevelFilterClass) )]
+    [global::System.Runtime.InteropServices.ComImport()]
+    public interface AudioLevelFilter : global::AudioLevelLib.IAudioLevelInfo, global::AudioLevelLib._IAudioEvents_Event {
+    }
     [global::System.Runtime.InteropServices.ComSourceInterfacesAttribute(typeof(_IAudioEvents))]
     [global::System.Runtime.InteropServices.ClassInterfaceAttribute(global::System.Runtime.InteropServices.ClassInterfaceType.None)]
     [global::System.Runtime.InteropServices.TypeLibTypeAttribute ( ( global::System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate ) )]
@@ -120,6 +154,7 @@ namespace AudioLevelLib {
         [global::System.Runtime.CompilerServices.MethodImplAttribute ( global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall )]
         [global::System.Runtime.InteropServices.DispIdAttribute ( 1 )]
         public virtual extern void InsertInGraph ([global::System.Runtime.InteropServices.InAttribute()] [global::System.Runtime.InteropServices.MarshalAsAttribute ( global::System.Runtime.InteropServices.UnmanagedType.IUnknown )] object pGraph);
+        public virtual extern event global::AudioLevelLib._IAudioEvents_OnFrameEventHandler OnFrame;
     }
     [global::System.Runtime.InteropServices.TypeLibTypeAttribute ( ( global::System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable ) )]
     [global::System.Runtime.InteropServices.InterfaceTypeAttribute ( global::System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch )]
@@ -132,6 +167,12 @@ namespace AudioLevelLib {
         [global::System.Runtime.CompilerServices.MethodImplAttribute ( global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall )]
         [global::System.Runtime.InteropServices.DispIdAttribute ( 1 )]
         void OnFrame (int RMSLeft, int RMSRight, int PeakLeft, int PeakRight, double tStart, double tStop);
+    }
+    [global::System.Runtime.InteropServices.ComEventInterfaceAttribute ( typeof(global::AudioLevelLib._IAudioEvents), typeof(global::AudioLevelLib._IAudioEvents_EventProvider) )]
+    [global::System.Runtime.InteropServices.TypeLibTypeAttribute ( ( global::System.Runtime.InteropServices.TypeLibTypeFlags.FHidden ) )]
+    [global::System.Runtime.InteropServices.ComVisible(false)]
+    public interface _IAudioEvents_Event {
+        event global::AudioLevelLib._IAudioEvents_OnFrameEventHandler OnFrame;
     }
     [global::System.Runtime.InteropServices.ComVisible(false)]
     public delegate void _IAudioEvents_OnFrameEventHandler (int RMSLeft, int RMSRight, int PeakLeft, int PeakRight, double tStart, double tStop);

@@ -54,6 +54,20 @@ Module Program
         AddHandler report.ButtonClicked, Sub(name As String) Say("007 ButtonClicked: " & name)
         Site(tabs, report, "007 Report toolbar")
 
+        ' A file named on the command line gets its audio levels and speech segments at 25 fps;
+        ' Esc cancels the run, as the control's progress label says.
+        Dim audio As New InteropAudioProcessor.InteropAudioLevel() With {.isEnhancedSpeech = True}
+        AddHandler audio.StartEvent, Sub(text As String) Say("003 StartEvent: " & text)
+        AddHandler audio.FailedAsyncEvent, Sub(text As String) Say("003 FailedAsyncEvent: " & text)
+        AddHandler audio.FinishAsyncEvent, Sub(success As Boolean, frames As Integer, dataFile As String, speechFile As String) Say("003 FinishAsyncEvent: " & success & " " & frames & " " & dataFile & " " & speechFile)
+        Site(tabs, audio, "003 Audio levels")
+        Dim args As String() = Environment.GetCommandLineArgs()
+        If args.Length > 1 Then
+            AddHandler form.Shown, Sub() audio.StartProcessing(args(1), 25, True, 10, 250, 5, 3, True)
+        End If
+        form.KeyPreview = True
+        AddHandler form.KeyDown, Sub(sender As Object, e As KeyEventArgs) If e.KeyCode = Keys.Escape Then audio.Cancel()
+
         Application.Run(form)
     End Sub
 

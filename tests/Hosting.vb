@@ -24,9 +24,14 @@ Friend Module Hosting
         Next
     End Sub
 
-    ''' <summary>A designer field of the control, such as RichTextBox1.</summary>
+    ''' <summary>
+    ''' A designer field of the control, such as RichTextBox1. A WithEvents field is compiled as a
+    ''' property over a backing field named with a leading underscore.
+    ''' </summary>
     Function Child(Of T)(ByVal ctl As Object, ByVal name As String) As T
-        Return CType(ctl.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase).GetValue(ctl), T)
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase
+        Dim field As FieldInfo = If(ctl.GetType().GetField(name, flags), ctl.GetType().GetField("_" & name, flags))
+        Return CType(field.GetValue(ctl), T)
     End Function
 
     ''' <summary>Raises a protected On… method of a child control, as its window would.</summary>

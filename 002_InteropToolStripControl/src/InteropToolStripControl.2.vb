@@ -212,10 +212,10 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     ''' <summary>
-    ''' No Handles clause here, so this runs only if it is wired up elsewhere. The download blocks
-    ''' until done, and UpdateButtonClicked is raised only when the user presses OK.
+    ''' Runs when the Update button is clicked. The download blocks until done, and
+    ''' UpdateButtonClicked is raised only when the user presses OK.
     ''' </summary>
-    Private Sub Update_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Update_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Update.Click
         Dim strChanges As String
 
         ToolStripMain.Capture = False
@@ -309,7 +309,7 @@ Partial Public Class InteropToolStripControl
         Dim item As ToolStripItem
         Dim key As String
 
-        If My.Settings.ToolbarItems.ToString() = String.Empty Then Return
+        If My.Settings.ToolbarItems Is Nothing OrElse My.Settings.ToolbarItems.Count = 0 Then Return
 
         table = New Dictionary(Of String, ToolStripItem)
         ' Every strip item needs a unique Name, because Add throws on a duplicate key. The table
@@ -511,7 +511,7 @@ Partial Public Class InteropToolStripControl
         Dim strNewFileName As String
         Dim offset As Integer
         Dim bytesRead As Integer
-        Dim originVer As String = "https://www.vendor.example/downloads/app6/version.txt"
+        Dim originVer As String = My.Settings.UpdateServer & "version.txt"
         Dim s As IO.Stream
         Dim FileSize As Long
         Dim data() As Byte
@@ -589,7 +589,7 @@ Partial Public Class InteropToolStripControl
         Dim strNewFileName As String
         Dim offset As Integer
         Dim bytesRead As Integer
-        Dim originVer As String = "https://www.vendor.example/downloads/app6/changes.txt"
+        Dim originVer As String = My.Settings.UpdateServer & "changes.txt"
         Dim s As IO.Stream
         Dim FileSize As Long
         Dim data() As Byte

@@ -33,6 +33,56 @@ Module Program
         AddHandler rich.MouseUp, Sub(button As Short, shift As Short, x As Short, y As Short) Say("001 MouseUp: " & button & " " & shift & " " & x & " " & y)
         Site(tabs, rich, "001 Rich text")
 
+        ' The toolbar keeps its layout between runs, lists the host's files under Open and switches
+        ' backups on and off. Given "minor revision" arguments, the host asks its update server
+        ' whether a newer version exists.
+        Dim tool As New InteropToolStripControl.InteropToolStripControl()
+        For Each name As String In {"first.srt", "second.srt", "third.srt"}
+            tool.AddMenuItem(name)
+        Next
+        tool.LoadLayout()
+        tool.SwitchImages(True)
+        Dim backups As Boolean
+        AddHandler form.FormClosing, Sub() tool.SaveLayout()
+        AddHandler tool.ButtonClicked, Sub(name As String) Say("002 ButtonClicked: " & name)
+        AddHandler tool.OpenButtonClicked, Sub() Say("002 OpenButtonClicked")
+        AddHandler tool.OpenDropDownClicked, Sub(name As String, index As Integer) Say("002 OpenDropDownClicked: " & name & " " & index)
+        AddHandler tool.FileCleanClicked, Sub() Say("002 FileCleanClicked")
+        AddHandler tool.FileCleanSettingsClicked, Sub() Say("002 FileCleanSettingsClicked")
+        AddHandler tool.BackupButtonClicked, Sub() Say("002 BackupButtonClicked")
+        AddHandler tool.BackupDropDownClicked,
+            Sub(name As String)
+                Say("002 BackupDropDownClicked: " & name)
+                If name = "EnableBackups" Then backups = Not backups : tool.SetBackupStatus(backups)
+            End Sub
+        AddHandler tool.ExportButtonClicked, Sub() Say("002 ExportButtonClicked")
+        AddHandler tool.ExportDropDownClicked, Sub(name As String) Say("002 ExportDropDownClicked: " & name)
+        AddHandler tool.ImportButtonClicked, Sub() Say("002 ImportButtonClicked")
+        AddHandler tool.ImportDropDownClicked, Sub(name As String) Say("002 ImportDropDownClicked: " & name)
+        AddHandler tool.AspectDropDownClicked, Sub(name As String) Say("002 AspectDropDownClicked: " & name)
+        AddHandler tool.ProfileDropDownClicked, Sub(name As String) Say("002 ProfileDropDownClicked: " & name)
+        AddHandler tool.DisplaySettingsClicked, Sub() Say("002 DisplaySettingsClicked")
+        AddHandler tool.VideoFormatDropDownClicked, Sub(text As String) Say("002 VideoFormatDropDownClicked: " & text)
+        AddHandler tool.ChecksButtonClicked, Sub() Say("002 ChecksButtonClicked")
+        AddHandler tool.ChecksDropDownClicked, Sub() Say("002 ChecksDropDownClicked")
+        AddHandler tool.PunctuationSettingsClicked, Sub() Say("002 PunctuationSettingsClicked")
+        AddHandler tool.CheckPunctuationButtonClicked, Sub() Say("002 CheckPunctuationButtonClicked")
+        AddHandler tool.AddOrRemoveButtonsClicked, Sub() Say("002 AddOrRemoveButtonsClicked")
+        AddHandler tool.DefaultLayoutButtonClicked, Sub() Say("002 DefaultLayoutButtonClicked")
+        AddHandler tool.UpdateButtonClicked, Sub() Say("002 UpdateButtonClicked")
+        AddHandler tool.DisplaySettingsDropDownClicked,
+            Sub(name As String)
+                Say("002 DisplaySettingsDropDownClicked: " & name)
+                Dim fontName As String = "Sans", fontSize As Single = 12, fontBold As Boolean
+                If name = "DisplayFont" AndAlso tool.GetDisplayFont(fontName, fontSize, fontBold) Then Say("002 GetDisplayFont: " & fontName & " " & fontSize & " " & fontBold)
+            End Sub
+        AddHandler form.Shown,
+            Sub()
+                Dim args As String() = Environment.GetCommandLineArgs()
+                If args.Length = 3 Then Say("002 CheckForUpdates: " & tool.CheckForUpdates(CInt(args(1)), CInt(args(2))))
+            End Sub
+        Site(tabs, tool, "002 Toolbar")
+
         Dim list As New InteropListViewControl.InteropListViewControl()
         list.ColumnHeaderZeroText = "No."
         list.ColumnHeaderOneText = "Text"

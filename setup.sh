@@ -1,6 +1,6 @@
 # Sourced by test.sh and start.sh: installs the Debian packages a run needs, once, and sets the
 # Latin-1 locale, so the system ANSI code page the controls convert through is Windows-1252.
-packages="mono-devel libmono-system-windows-forms4.0-cil libgdiplus xvfb xauth locales"
+packages="mono-devel libmono-system-windows-forms4.0-cil libgdiplus xvfb xauth locales xdotool"
 sudo=""; [ "$(id -u)" = 0 ] || sudo=sudo
 if ! dpkg -s $packages >/dev/null 2>&1; then
   $sudo apt-get update -q

@@ -29,6 +29,30 @@ Friend Module Hosting
         Return CType(ctl.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase).GetValue(ctl), T)
     End Function
 
+    ''' <summary>
+    ''' Types on the X keyboard, as a user does, into the box after giving it the focus: each
+    ''' command is one run of xdotool ("type 'Hi'", "key Return"). Lets the events through until
+    ''' done holds, or five seconds pass.
+    ''' </summary>
+    Sub TypeKeys(ByVal box As Control, ByVal done As Func(Of Boolean), ByVal ParamArray commands As String())
+        box.Focus()
+        Pump()
+        Dim spot As Point = box.PointToScreen(New Point(box.Width \ 2, box.Height \ 2))
+        Dim until As Date = Date.Now.AddSeconds(5)
+        For Each command As String In {"mousemove " & spot.X & " " & spot.Y}.Concat(commands)
+            Using xdotool As Process = Process.Start(New ProcessStartInfo("xdotool", command) With {.UseShellExecute = False})
+                While Not xdotool.HasExited
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(10)
+                End While
+            End Using
+        Next
+        While Not done() AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
     ''' <summary>Raises a protected On… method of a child control, as its window would.</summary>
     Sub Raise(ByVal ctl As Control, ByVal method As String, ByVal e As EventArgs)
         ctl.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {e})

@@ -54,6 +54,20 @@ Module Program
         AddHandler report.ButtonClicked, Sub(name As String) Say("007 ButtonClicked: " & name)
         Site(tabs, report, "007 Report toolbar")
 
+        Dim box As New InteropTextBox.InteropTextBox()
+        AddHandler box.Change, Sub() Say("009 Change: " & box.Text)
+        AddHandler box.FileChanged, Sub() Say("009 FileChanged")
+        AddHandler box.KeyDown, Sub(code As Short, shift As Short) Say("009 KeyDown: " & code & " " & shift)
+        AddHandler box.KeyUp, Sub(code As Short, shift As Short) Say("009 KeyUp: " & code & " " & shift)
+        AddHandler box.KeyPress, Sub(ascii As Short) Say("009 KeyPress: " & ascii)
+        AddHandler box.ControlPressed, Sub(key As String) Say("009 ControlPressed: " & key)
+        AddHandler box.ControlShiftPressed, Sub(key As String) Say("009 ControlShiftPressed: " & key)
+        AddHandler box.CtrlEnter, Sub() Say("009 CtrlEnter")
+        AddHandler box.F5Pressed, Sub() Say("009 F5Pressed")
+        AddHandler box.MouseDown, Sub(button As Short, shift As Short, x As Short, y As Short) Say("009 MouseDown: " & button & " " & shift & " " & x & " " & y)
+        AddHandler box.MouseScroll, Sub(delta As Integer) Say("009 MouseScroll: " & delta)
+        Site(tabs, box, "009 Text box")
+
         Application.Run(form)
     End Sub
 

@@ -11,7 +11,8 @@ Public Class CommonTests
                     New Object() {GetType(InteropAudioProcessor.InteropAudioLevel)},
                     New Object() {GetType(InteropListViewControl.InteropListViewControl)},
                     New Object() {GetType(InteropBitmapRender.InteropBitmapRender)},
-                    New Object() {GetType(InteropReportToolbar.InteropReportToolbar)}}
+                    New Object() {GetType(InteropReportToolbar.InteropReportToolbar)},
+                    New Object() {GetType(InteropTextBox.InteropTextBox)}}
         End Get
     End Property
 

@@ -9,7 +9,8 @@ Public Class CommonTests
         Get
             Return {New Object() {GetType(InteropRichTextBox.InteropRichTextBox)},
                     New Object() {GetType(InteropListViewControl.InteropListViewControl)},
-                    New Object() {GetType(InteropReportToolbar.InteropReportToolbar)}}
+                    New Object() {GetType(InteropReportToolbar.InteropReportToolbar)},
+                    New Object() {GetType(InteropSyncGroup.InteropSubtitleHolder)}}
         End Get
     End Property
 

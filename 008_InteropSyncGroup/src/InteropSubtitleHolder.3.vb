@@ -219,8 +219,8 @@ Partial Public Class InteropSubtitleHolder
     'set/get properties of main UI controls
     '-------------------------------------------------------------------------------------
 
-    Private selectedColor As Color = Color.FromArgb(255, 192, 128)
-    Private nonSelectedColor As Color = Color.FromArgb(240, 240, 240)
+    Private selectedColor As Color = System.Drawing.Color.FromArgb(255, 192, 128)
+    Private nonSelectedColor As Color = System.Drawing.Color.FromArgb(240, 240, 240)
 
     Public Sub MakeVisibleLast() Implements _InteropSubtitleHolder.MakeVisibleLast
         labelCPSLast.Visible = True
@@ -388,9 +388,9 @@ Partial Public Class InteropSubtitleHolder
     WriteOnly Property OutlineCurrent() As Boolean Implements _InteropSubtitleHolder.OutlineCurrent
         Set(ByVal value As Boolean)
             If value Then
-                labelOL.ForeColor = Color.Black
+                labelOL.ForeColor = System.Drawing.Color.Black
             Else
-                labelOL.ForeColor = Color.Silver
+                labelOL.ForeColor = System.Drawing.Color.Silver
             End If
         End Set
     End Property
@@ -495,9 +495,9 @@ Partial Public Class InteropSubtitleHolder
     WriteOnly Property OutlineLast() As Boolean Implements _InteropSubtitleHolder.OutlineLast
         Set(ByVal value As Boolean)
             If value Then
-                labelOLLast.ForeColor = Color.Black
+                labelOLLast.ForeColor = System.Drawing.Color.Black
             Else
-                labelOLLast.ForeColor = Color.Silver
+                labelOLLast.ForeColor = System.Drawing.Color.Silver
             End If
         End Set
     End Property
@@ -638,9 +638,9 @@ Partial Public Class InteropSubtitleHolder
     WriteOnly Property OutlineNext() As Boolean Implements _InteropSubtitleHolder.OutlineNext
         Set(ByVal value As Boolean)
             If value Then
-                labelOLNext.ForeColor = Color.Black
+                labelOLNext.ForeColor = System.Drawing.Color.Black
             Else
-                labelOLNext.ForeColor = Color.Silver
+                labelOLNext.ForeColor = System.Drawing.Color.Silver
             End If
         End Set
     End Property

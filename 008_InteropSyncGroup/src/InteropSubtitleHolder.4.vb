@@ -167,10 +167,10 @@ Partial Public Class InteropSubtitleHolder
 
     Public Property MenuItemChecked(ByVal menuName As String) As Boolean
         Get
-            Return cmSave.Items.Item(menuName).Enabled
+            Return CType(cmSave.Items.Item(menuName), ToolStripMenuItem).Checked
         End Get
         Set(ByVal value As Boolean)
-            cmSave.Items.Item(menuName).Enabled = value
+            CType(cmSave.Items.Item(menuName), ToolStripMenuItem).Checked = value
         End Set
     End Property
 
@@ -798,11 +798,12 @@ Partial Public Class InteropSubtitleHolder
     End Sub
 
     Private Function SubripMSToFrames(ByVal Cue As String) As String
-        ' Takes the first eight characters as hh:mm:ss and divides the last three by 25, formatted
-        ' to two digits. Example: "00:01:02,500" gives "00:01:02" plus ":" plus 500/25 = 20, so
-        ' "00:01:02:20". The comma and anything between the eighth and the last three characters
+        ' Takes the first eight characters as hh:mm:ss and divides the last three by 40, the length
+        ' in ms of one frame at 25 frames a second, keeping the whole frames, formatted to two
+        ' digits. Example: "00:01:02,500" gives "00:01:02" plus ":" plus 500\40 = 12, so
+        ' "00:01:02:12". The comma and anything between the eighth and the last three characters
         ' is dropped.
-        SubripMSToFrames = Strings.Left(Cue, 8) + ":" + Format(Val(Strings.Right(Cue, 3))/25, "00")
+        SubripMSToFrames = Strings.Left(Cue, 8) + ":" + Format(Val(Strings.Right(Cue, 3)) \ 40, "00")
     End Function
     
     Private Function UnformatCues(ByVal szTime As String) As String

@@ -64,7 +64,7 @@ Partial Public Class InteropSubtitleHolder
 
                     iFileLinesTextOnly = iFileLines(i).Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
 
-                    If iFileLinesTextOnly.Length > 1 Then
+                    If iFileLinesTextOnly.Length > 2 Then
 
                         files.m_SubtitleTimeIn(i) = UnformatCues(iFileLinesTextOnly(1))
                         files.m_SubtitleTimeOut(i) = UnformatCues(iFileLinesTextOnly(2))

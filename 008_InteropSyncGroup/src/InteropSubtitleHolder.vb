@@ -256,6 +256,36 @@ Partial Public Class InteropSubtitleHolder
 
 #End Region
 
+    ''' <summary>
+    ''' The delegate types of the events, with the arguments their RaiseEvent sites pass.
+    ''' </summary>
+    Public Delegate Sub ClickEventHandler()
+    Public Delegate Sub DblClickEventHandler()
+    Public Delegate Sub LastSubtitleClickedEventHandler()
+    Public Delegate Sub NextSubtitleClickedEventHandler()
+    Public Delegate Sub CurrentSubtitleClickedEventHandler(ByVal shiftPressed As Boolean)
+    Public Delegate Sub ButtonClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub ToolsDropDownButtonClickedEventHandler()
+    Public Delegate Sub RowDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub OutlineButtonClickedEventHandler()
+    Public Delegate Sub OutlineDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub ColorDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub OpenButtonClickedEventHandler()
+    Public Delegate Sub OpenDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub SaveButtonClickedEventHandler()
+    Public Delegate Sub SaveDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub ToolsDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub CopyDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub EncodingDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub ItalicButtonClickedEventHandler()
+    Public Delegate Sub ItalicDropDownClickedEventHandler(ByVal ButtonName As String)
+    Public Delegate Sub FindReplaceClickedEventHandler()
+    Public Delegate Sub SyncingChangedEventHandler(ByVal stopSyncing As Boolean)
+    Public Delegate Sub ImportTextOnlyFileEventHandler(ByVal lastIndex As Integer)
+    Public Delegate Sub ImportPACFileEventHandler(ByVal lastIndex As Integer)
+    Public Delegate Sub ImportSRTFileEventHandler(ByVal lastIndex As Integer)
+    Public Delegate Sub ImportCustomTextOneFileEventHandler(ByVal lastIndex As Integer)
+
     ''' <exclude />
     Private m_Selected As Boolean
 

@@ -54,6 +54,47 @@ Module Program
         AddHandler report.ButtonClicked, Sub(name As String) Say("007 ButtonClicked: " & name)
         Site(tabs, report, "007 Report toolbar")
 
+        Dim sync As New InteropSyncGroup.InteropSubtitleHolder()
+        sync.NumberLast = "1" : sync.NumberCurrent = "2" : sync.NumberNext = "3"
+        sync.InCueLast = "10:00:01:00" : sync.OutCueLast = "10:00:03:12" : sync.ReadingSpeedColor = &HFF
+        sync.Charset = 1251
+        sync.TextLast = "Ïðèâåò"     ' "Привет" as Windows-1251 bytes, passed as ANSI text
+        sync.TextNext = "Next subtitle"
+        AddHandler sync.ButtonClicked, Sub(name As String)
+                                           Say("008 ButtonClicked: " & name)
+                                           If name = "btnClose" Then sync.ClearSyncGroup() : sync.DisableToolbarButtons()
+                                       End Sub
+        AddHandler sync.ItalicButtonClicked, Sub() Say("008 ItalicButtonClicked")
+        AddHandler sync.OutlineButtonClicked, Sub() Say("008 OutlineButtonClicked")
+        AddHandler sync.OpenButtonClicked, Sub()
+                                               Say("008 OpenButtonClicked")
+                                               sync.EnableToolbarButtons()
+                                           End Sub
+        AddHandler sync.ToolsDropDownButtonClicked, Sub() Say("008 ToolsDropDownButtonClicked")
+        AddHandler sync.RowDropDownClicked, Sub(name As String) Say("008 RowDropDownClicked: " & name)
+        AddHandler sync.ColorDropDownClicked, Sub(name As String) Say("008 ColorDropDownClicked: " & name)
+        AddHandler sync.OutlineDropDownClicked, Sub(name As String) Say("008 OutlineDropDownClicked: " & name)
+        AddHandler sync.OpenDropDownClicked, Sub(name As String) Say("008 OpenDropDownClicked: " & name)
+        AddHandler sync.SaveDropDownClicked, Sub(name As String) Say("008 SaveDropDownClicked: " & name)
+        AddHandler sync.ToolsDropDownClicked, Sub(name As String) Say("008 ToolsDropDownClicked: " & name)
+        AddHandler sync.ItalicDropDownClicked, Sub(name As String) Say("008 ItalicDropDownClicked: " & name)
+        AddHandler sync.FindReplaceClicked, Sub() Say("008 FindReplaceClicked")
+        AddHandler sync.FontSizeChanged, Sub(size As Integer) Say("008 FontSizeChanged: " & size)
+        AddHandler sync.CurrentSubtitleClicked, Sub(shift As Boolean) Say("008 CurrentSubtitleClicked: " & shift)
+        AddHandler sync.LastSubtitleClicked, Sub() Say("008 LastSubtitleClicked")
+        AddHandler sync.NextSubtitleClicked, Sub() Say("008 NextSubtitleClicked")
+        Dim imported = Sub(kind As String, last As Integer, textOnly As Boolean)
+                           Say("008 " & kind & ": " & last)
+                           For i As Integer = 0 To last
+                               Say("    " & i & If(textOnly, "", " " & sync.SubtitleTimeIn(i) & " " & sync.SubtitleTimeOut(i) & " align " & sync.SubtitleAlignment(i) & " row " & sync.SubtitleRow(i)) & " " & Replace(sync.SubtitleText(i), vbCrLf, " | "))
+                           Next
+                       End Sub
+        AddHandler sync.ImportTextOnlyFile, Sub(last As Integer) imported("ImportTextOnlyFile", last, True)
+        AddHandler sync.ImportSRTFile, Sub(last As Integer) imported("ImportSRTFile", last, False)
+        AddHandler sync.ImportCustomTextOneFile, Sub(last As Integer) imported("ImportCustomTextOneFile", last, False)
+        AddHandler sync.ImportPACFile, Sub(last As Integer) imported("ImportPACFile", last, False)
+        Site(tabs, sync, "008 Sync group")
+
         Application.Run(form)
     End Sub
 

@@ -1,0 +1,26 @@
+''' <summary>
+''' The subtitles of the last import, shared by every instance of the control. The imports fill
+''' the arrays; index i is the same subtitle in each of them. SubtitleText, SubtitleTimeIn,
+''' SubtitleTimeOut, SubtitleAlignment, SubtitleRow and SubHolder read them back.
+''' </summary>
+Friend NotInheritable Class files
+
+    ''' <summary>Text, lines joined with CRLF, italics between "&lt;" and "&gt;".</summary>
+    Public Shared m_SubtitleText() As String
+
+    ''' <summary>In cue as hhmmssff.</summary>
+    Public Shared m_SubtitleTimeIn() As String
+
+    ''' <summary>Out cue as hhmmssff.</summary>
+    Public Shared m_SubtitleTimeOut() As String
+
+    ''' <summary>0 left, 1 centre, 2 right, in the order of the toolbar's align buttons.</summary>
+    Public Shared m_SubtitleAlignment() As Integer
+
+    ''' <summary>Vertical position: the screen row the subtitle starts on.</summary>
+    Public Shared m_SubtitleRow() As Integer
+
+    ''' <summary>Each subtitle as one object, filled by the PAC import.</summary>
+    Public Shared m_Subtitle() As Subtitle
+
+End Class

@@ -14,7 +14,7 @@ Friend NotInheritable Class files
     ''' <summary>Out cue as hhmmssff.</summary>
     Public Shared m_SubtitleTimeOut() As String
 
-    ''' <summary>0 left, 1 centre, 2 right, in the order of the toolbar's align buttons.</summary>
+    ''' <summary>Justification: 0 left, 1 centre (what the SRT import stores), 2 right.</summary>
     Public Shared m_SubtitleAlignment() As Integer
 
     ''' <summary>Vertical position: the screen row the subtitle starts on.</summary>

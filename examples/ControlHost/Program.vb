@@ -58,8 +58,8 @@ Module Program
         sync.NumberLast = "1" : sync.NumberCurrent = "2" : sync.NumberNext = "3"
         sync.InCueLast = "10:00:01:00" : sync.OutCueLast = "10:00:03:12" : sync.ReadingSpeedColor = &HFF
         sync.Charset = 1251
-        sync.TextLast = "Ïðèâåò"     ' "Привет" as Windows-1251 bytes, passed as ANSI text
-        sync.TextNext = "Next subtitle"
+        sync.TextLast = "Ïðèâåò"     ' "Привет" and "Далее" as Windows-1251 bytes, passed as ANSI text
+        sync.TextNext = "Äàëåå"
         AddHandler sync.ButtonClicked, Sub(name As String)
                                            Say("008 ButtonClicked: " & name)
                                            If name = "btnClose" Then sync.ClearSyncGroup() : sync.DisableToolbarButtons()

@@ -12,6 +12,7 @@ Public Class CommonTests
                     New Object() {GetType(InteropListViewControl.InteropListViewControl)},
                     New Object() {GetType(InteropBitmapRender.InteropBitmapRender)},
                     New Object() {GetType(InteropReportToolbar.InteropReportToolbar)},
+                    New Object() {GetType(InteropSyncGroup.InteropSubtitleHolder)},
                     New Object() {GetType(InteropTextBox.InteropTextBox)}}
         End Get
     End Property

@@ -56,6 +56,13 @@ Friend Module Hosting
         End While
     End Sub
 
+    ''' <summary>A key pressed in the control's text box, as its KeyDown handler sees it.</summary>
+    Function Press(ByVal ctl As Control, ByVal keyData As Keys) As KeyEventArgs
+        Dim e As New KeyEventArgs(keyData)
+        Raise(ctl.Controls(0), "OnKeyDown", e)
+        Return e
+    End Function
+
     ''' <summary>Raises a protected On… method of a child control, as its window would.</summary>
     Sub Raise(ByVal ctl As Control, ByVal method As String, ByVal e As EventArgs)
         ctl.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {e})

@@ -7,13 +7,6 @@ Public Class RichTextBoxKeysTests
         Return CType(rich.Controls(0), RichTextBox)
     End Function
 
-    ''' <summary>A key pressed in the box, as its KeyDown handler sees it.</summary>
-    Private Shared Function Press(ByVal rich As InteropRichTextBox.InteropRichTextBox, ByVal keyData As Keys) As KeyEventArgs
-        Dim e As New KeyEventArgs(keyData)
-        Raise(Box(rich), "OnKeyDown", e)
-        Return e
-    End Function
-
     <Fact>
     Public Sub TypedTextWithShiftAndEnterLandsAsTypedAndItsLinesReadBack()
         Dim rich As New InteropRichTextBox.InteropRichTextBox()

@@ -7,13 +7,6 @@ Public Class TextBoxTests
         Return CType(text.Controls(0), TextBox)
     End Function
 
-    ''' <summary>A key pressed in the box, as its KeyDown handler sees it.</summary>
-    Private Shared Function Press(ByVal text As InteropTextBox.InteropTextBox, ByVal keyData As Keys) As KeyEventArgs
-        Dim e As New KeyEventArgs(keyData)
-        Raise(Box(text), "OnKeyDown", e)
-        Return e
-    End Function
-
     <Fact>
     Public Sub TypedSubtitleWithDashShiftAndEnterLandsAsTypedAndItsLinesReadBack()
         Dim text As New InteropTextBox.InteropTextBox()

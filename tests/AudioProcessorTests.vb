@@ -80,16 +80,30 @@ Public Class AudioProcessorTests
         PumpUntil(Function() finish IsNot Nothing)
 
         Assert.Equal(True, finish(0))
-        Assert.Equal(70, finish(1))
+        ' The last 10 ms buffer starts in the second half of frame 69, and its start time rounds to
+        ' a frame 70 of its own.
+        Assert.Equal(71, finish(1))
         Assert.True(labels.Where(Function(l) l.StartsWith("Processing audio")).Count() > 2, String.Join("|", labels))
         ' Peak levels, 91 above the -91 dBFS floor: high in the tones, 0 in the silences.
         Dim levels As Integer() = ReadIntegers(CStr(finish(2)))
-        Assert.Equal(140, levels.Length)
-        For frame As Integer = 0 To 69
+        Assert.Equal(142, levels.Length)
+        For frame As Integer = 0 To 70
             Assert.Equal(If(InTone(frame), 85, 0), levels(2 * frame))
             Assert.Equal(If(InTone(frame), 79, 0), levels(2 * frame + 1))
         Next
         Assert.Null(failedText)
+    End Sub
+
+    <Fact>
+    Public Sub EveryFrameOfTheTonesGetsALevelAtNearlySixtyFramesASecond()
+        Const fastRate As Single = 59.94
+        ctl.StartProcessing(wav, fastRate, True, 10, 250, 5, 3)
+        PumpUntil(Function() finish IsNot Nothing)
+
+        Dim levels As Integer() = ReadIntegers(CStr(finish(2)))
+        For frame As Integer = 0 To CInt(finish(1)) - 1
+            Assert.Equal(If(InTone(CInt(Math.Floor(frame / fastRate * FrameRate))), 85, 0), levels(2 * frame))
+        Next
     End Sub
 
     <Fact>

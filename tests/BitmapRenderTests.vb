@@ -196,6 +196,16 @@ Public Class BitmapRenderTests
         Assert.Equal(New Size(FrameWidth, FrameHeight), shown.Size)
         Assert.True(Where(shown, Opaque(Color.Red)).Count > 200, "red text")
         Assert.True(Where(shown, Opaque(Color.Yellow)).Count > 200, "yellow text")
+
+        ' The zoomed size holds in the larger control, and a preview larger than it scrolls.
+        m_render.Zoom(0.5)
+        Pump()
+        Assert.Equal(New Size(FrameWidth \ 2, FrameHeight \ 2), New Size(m_render.PictureBoxWidth, m_render.PictureBoxHeight))
+        Assert.False(m_render.HorizontalScroll.Visible)
+        m_render.Zoom(2)
+        Pump()
+        Assert.Equal(New Size(FrameWidth * 2, FrameHeight * 2), preview.Size)
+        Assert.True(m_render.HorizontalScroll.Visible AndAlso m_render.VerticalScroll.Visible)
     End Sub
 
 End Class

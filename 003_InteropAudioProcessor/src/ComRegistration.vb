@@ -8,8 +8,8 @@ Namespace Global.Microsoft.InteropFormTools
     ''' </summary>
     Friend NotInheritable Class ComRegistration
 
-        ' OLEMISC_RECOMPOSEONRESIZE, CANTLINKINSIDE, INSIDEOUT, ACTIVATEWHENVISIBLE and
-        ' SETCLIENTSITEFIRST.
+        ' OLEMISC_RECOMPOSEONRESIZE (1h), INSIDEOUT (80h), ACTIVATEWHENVISIBLE (100h) and
+        ' SETCLIENTSITEFIRST (20000h).
         Private Const MiscStatus As String = "131457"
 
         Private Shared Function ClassKeyName(ByVal t As Type) As String

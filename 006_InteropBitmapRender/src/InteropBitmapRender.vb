@@ -1995,6 +1995,8 @@ Partial Public Class InteropBitmapRender
         pbPreview.Top = CInt((Me.Top - pbPreview.Top) / 2)
     End Sub
     Public Sub Zoom(ByVal zoomValue As Single)
+        ' Docked with Fill, the layout would put the control's own size straight back.
+        pbPreview.Dock = DockStyle.None
         pbPreview.Width = CInt(m_imageWidth * zoomValue)
         pbPreview.Height = CInt(m_imageHeight * zoomValue)
         PreviewBitmap()

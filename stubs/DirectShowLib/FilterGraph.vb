@@ -1,6 +1,6 @@
 ' Stand-in for DirectShow's filter graph manager (DirectShowLib's FilterGraph, quartz.dll). It
 ' renders a PCM WAV file, decoded by NAudio.Core's WaveFileReader, and runs it on its own thread
-' in real time through the filters added to it, 25 ms a buffer. It reports position, duration,
+' in real time through the filters added to it, 10 ms a buffer. It reports position, duration,
 ' time format and seeking capabilities, signals EC_COMPLETE through WaitForCompletion at the end
 ' of the stream, and stops.
 Imports System.Threading
@@ -13,7 +13,7 @@ Public Class FilterGraph
     Private Const E_ABORT As Integer = &H80004004
     Private Const E_NOINTERFACE As Integer = &H80004002
     Private Const E_INVALIDARG As Integer = &H80070057
-    Private Const BuffersPerSecond As Integer = 40
+    Private Const BuffersPerSecond As Integer = 100
     Private Const UnitsPerSecond As Long = 10000000   ' REFERENCE_TIME: 100 ns
     Private Shared ReadOnly TimeFormatMediaTime As New Guid("7b785574-8c82-11cf-bc0c-00aa00ac74f6")
 

@@ -94,6 +94,8 @@ Public Class RichTextBoxKeysTests
             Assert.Equal(3, rich.CharactersInLineOne())
             Assert.Equal(9, rich.CharactersInLineTwo())
             Assert.Equal("", rich.GetLine(7))
+            rich.Text = "caf" & ChrW(&HE9) & " au lait" & vbLf & "na" & ChrW(&HEF) & "ve"
+            Assert.Equal({"caf" & ChrW(&HE9) & " au lait", "na" & ChrW(&HEF) & "ve"}, rich.GetAllLines())
             ' A line wider than the box wraps, and the wrapped parts count as lines.
             rich.Text = String.Join(" ", Enumerable.Repeat("word", 80))
             Assert.True(rich.GetLineCount() > 1)

@@ -191,24 +191,40 @@ Public Class TextBoxTests
             Assert.Equal(text.Text, String.Concat(text.GetAllLines()))
             text.Text = "solo"
             Assert.Equal(0, text.CharactersInLineTwo())
+            text.Text = "one" & vbCrLf & "two" & vbCrLf & "three"
+            text.SelStart = 0
+            Assert.Equal(0, text.GetCurrentLineNumber())
+            text.SelStart = 5
+            Assert.Equal(1, text.GetCurrentLineNumber())
+            text.SelLength = 6
+            Assert.Equal(2, text.GetLastLineSelected())
         End Using
     End Sub
 
     <Fact>
-    Public Sub DroppedTextGoesInAtTheCaretOnlyWhenDraggingIsOn()
-        Dim text As New InteropTextBox.InteropTextBox()
-        Using host As Form = Site(text)
-            text.Text = "ab"
-            text.SelStart = 1
-            Dim drop As New DragEventArgs(New DataObject(DataFormats.UnicodeText, "XY"), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
-            Raise(Box(text), "OnDragEnter", drop)
-            Assert.Equal(DragDropEffects.Copy, drop.Effect)
-            text.EnableDragging = False
-            Raise(Box(text), "OnDragDrop", drop)
-            Assert.Equal("ab", text.Text)
-            text.EnableDragging = True
-            Raise(Box(text), "OnDragDrop", drop)
-            Assert.Equal("aXYb", text.Text)
+    Public Sub TextDraggedFromOneBoxGoesInWhereItIsDroppedOnlyWhenDraggingIsOn()
+        Dim source As New InteropTextBox.InteropTextBox() With {.Dock = DockStyle.Top}
+        Dim target As New InteropTextBox.InteropTextBox()
+        Using host As Form = Site(target)
+            host.Controls.Add(source)
+            source.Text = "hello world"
+            target.Text = "Say: !"
+            Pump()
+            Dim from As Point = Box(source).PointToScreen(Box(source).GetPositionFromCharIndex(8))
+            Dim at As Point = Box(target).PointToScreen(Box(target).GetPositionFromCharIndex(2))
+            Dim drag As String = String.Format("mousemove {0} {1} mousedown 1 mousemove {2} {3} sleep 0.3 mousemove {4} {5} sleep 0.3 mouseup 1", from.X, from.Y + 4, from.X + 20, from.Y + 20, at.X, at.Y + 4)
+            source.EnableDragging = True
+            target.EnableDragging = False
+            source.SelStart = 6
+            source.SelLength = 5
+            TypeKeys(Box(source), Function() False, drag)
+            Assert.Equal("Say: !", target.Text)
+            target.EnableDragging = True
+            source.SelStart = 6
+            source.SelLength = 5
+            TypeKeys(Box(source), Function() target.Text <> "Say: !", drag)
+            Assert.Equal("Saworldy: !", target.Text)
+            Assert.Equal("hello world", source.Text)
         End Using
     End Sub
 

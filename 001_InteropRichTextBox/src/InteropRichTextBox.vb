@@ -101,6 +101,12 @@ Partial Public Class InteropRichTextBox
     Private Declare Auto Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lParam As String) As IntPtr
     Private Declare Auto Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
 
+    ' EM_GETLINE goes through SendMessageW with an LPWStr buffer: the message writes into the
+    ' string's own UTF-16 characters, so a line with non-ASCII characters comes back whole.
+    <DllImport("user32.dll")> _
+    Private Shared Function SendMessageW(ByVal hWnd As IntPtr, ByVal Msg As UInteger, ByVal wParam As IntPtr, <MarshalAs(UnmanagedType.LPWStr)> ByVal lParam As String) As IntPtr
+    End Function
+
     ' Import the ToUnicodeEx function.
     <DllImport("user32.dll")> _
     Private Shared Function ToUnicodeEx(ByVal wVirtKey As UInt32, ByVal wScanCode As UInt32, ByVal lpKeyState() As Byte, <Out(), MarshalAs(UnmanagedType.LPWStr)> ByVal pwszBuff As StringBuilder, ByVal cchBuff As Int32, ByVal wFlags As UInt32, ByVal dwhkl As IntPtr) As Int32
@@ -949,7 +955,7 @@ Partial Public Class InteropRichTextBox
                     ' spaces.
                     line = ChrW(len) & Space(len - 1)
 
-                    r = SendMessage(Me.RichTextBox1.Handle, _
+                    r = SendMessageW(Me.RichTextBox1.Handle, _
                     EM_GETLINE, _
                     New System.IntPtr(LineNumber), _
                     line)

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The text box inside InteropTextBox. With DragEnabled, the selected text can be dragged out of
-''' the box, and text dropped on the box is inserted at the caret.
+''' the box, and text dropped on the box is inserted where it is dropped.
 ''' </summary>
 Public Class SpotTextBox
     Inherits TextBox
@@ -50,9 +50,24 @@ Public Class SpotTextBox
         End If
     End Sub
 
+    ''' <summary>
+    ''' The zero-based line, wrapped lines included, of the character at index. Mono's TextBox
+    ''' counts these lines from 1, so the line is found from the first character of each line.
+    ''' </summary>
+    Public Overrides Function GetLineFromCharIndex(ByVal index As Integer) As Integer
+        Dim line As Integer = 0
+        While GetFirstCharIndexFromLine(line + 1) >= 0 AndAlso GetFirstCharIndexFromLine(line + 1) <= index
+            line += 1
+        End While
+        Return line
+    End Function
+
     Protected Overrides Sub OnDragDrop(ByVal e As DragEventArgs)
         MyBase.OnDragDrop(e)
         If m_dragEnabled AndAlso e.Data.GetDataPresent(DataFormats.UnicodeText) Then
+            ' The caret goes to the character under the drop point, which comes in screen
+            ' coordinates.
+            Me.Select(GetCharIndexFromPosition(PointToClient(New Point(e.X, e.Y))), 0)
             SelectedText = CStr(e.Data.GetData(DataFormats.UnicodeText))
         End If
     End Sub

@@ -47,16 +47,25 @@ Public Class SyncGroupTests
 
     ''' <summary>
     ''' Clicks an import menu item; in the open dialog it shows, picks the file type, types the
-    ''' file's name and presses Open.
+    ''' file's name and presses Open. A message box that follows is noted in events ("MsgBox" and
+    ''' what it says) and closed with OK.
     ''' </summary>
     Private Sub Import(ByVal menuItem As String, ByVal fileName As String, Optional ByVal fileType As Integer = 1)
         Dim chooser As New Timer With {.Interval = 50}
+        Dim chosen As Boolean = False
         AddHandler chooser.Tick,
             Sub()
-                Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot host)
+                Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot host AndAlso f.Visible)
                 If dialog Is Nothing Then Return
-                chooser.Stop()
                 Dim fields As List(Of Control) = AllControls(dialog).ToList()
+                Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                If message IsNot Nothing Then   ' Mono's message box
+                    events.Add("MsgBox " & CStr(message.GetValue(dialog)))
+                    fields.OfType(Of Button)().Single().PerformClick()
+                    Return
+                End If
+                If chosen Then Return
+                chosen = True
                 Dim combos = fields.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox))
                 combos.Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDownList).SelectedIndex = fileType - 1
                 combos.Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
@@ -97,6 +106,9 @@ Public Class SyncGroupTests
         Assert.Equal(timeOut, ctl.SubtitleTimeOut(index))
         Assert.Equal(alignment, ctl.SubtitleAlignment(index))
         Assert.Equal(row, ctl.SubtitleRow(index))
+        Dim held As Subtitle = ctl.SubHolder(index)
+        Assert.Equal({text, timeIn, timeOut}, {held.Text, held.TimeIn, held.TimeOut})
+        Assert.Equal({alignment, row}, {held.Alignment, held.Row})
     End Sub
 
     '---------------------------------------------------------------------------------------------
@@ -272,6 +284,26 @@ Public Class SyncGroupTests
         Assert.True(ctl.UseUnicode)
     End Sub
 
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Shared Function setfsuid(ByVal fsuid As Integer) As Integer
+    End Function
+
+    <Fact>
+    Public Sub SrtImportFromTheMenuReadsAReadOnlyFile()
+        Dim fileName As String = File("readonly.srt", Encoding.UTF8.GetBytes(Srt))
+        IO.File.SetAttributes(fileName, FileAttributes.ReadOnly)
+        ' Root may write to any file: for root, the import runs as user nobody on the file system,
+        ' to whom the file is read-only too.
+        setfsuid(65534)
+        Try
+            Import("mnuImportSRTFile", fileName)
+        Finally
+            setfsuid(0)
+        End Try
+        Assert.Equal({"ImportSRTFile 1"}, events)
+        Assert.Equal("Bye", ctl.SubtitleText(1))
+    End Sub
+
     Private Const CustomOne As String = "[1]" & vbCrLf & "10:00:01:00" & vbCrLf & "10:00:02:12" & vbCrLf & "Señor ‘one’" & vbCrLf & "two" & vbCrLf &
                                         "[2]" & vbCrLf & "10:00:03:00" & vbCrLf &
                                         "[3]" & vbCrLf & "10:00:04:00" & vbCrLf & "10:00:05:00" & vbCrLf & "Bye" & vbCrLf
@@ -330,40 +362,58 @@ Public Class SyncGroupTests
         Return New Byte() {&HFE, justification, 3}.Concat(text).ToArray()
     End Function
 
-    Private Shared ReadOnly Latin As Encoding = Encoding.GetEncoding(1252)
+    ''' <summary>Text in a PAC character page: a string as its ASCII bytes, a number as one byte.</summary>
+    Private Shared Function PacText(ByVal ParamArray parts() As Object) As Byte()
+        Return parts.SelectMany(Function(part) If(TypeOf part Is String, Encoding.ASCII.GetBytes(CStr(part)), {CByte(part)})).ToArray()
+    End Function
 
     <Fact>
-    Public Sub PacImportReadsTextCuesJustificationAndRow()
+    Public Sub PacImportReadsTextWithItsDiacriticsCuesJustificationAndRow()
+        ' In the Latin page a diacritic byte comes before its letter: E3h grave, E2h acute, E0h tilde.
         Dim fileName As String = File("latin.pac", Pac(
-            Block(1, {1000, 112}, {1000, 312}, 10, Line(2, Latin.GetBytes("Señor <is>")), Line(2, Latin.GetBytes("here"))),
-            Block(2, {1000, 420}, {1000, 601}, 1, Line(1 Or 4, Latin.GetBytes("Left in italics"))),
-            Block(3, {1234, 5624}, {1234, 5824}, 11, Line(0, Latin.GetBytes("Right")))))
+            Block(1, {1000, 112}, {1000, 312}, 10, Line(2, PacText("Voil", &HE3, "a l'", &HE2, "et", &HE2, "e")), Line(2, PacText("Se", &HE0, "nor <is>"))),
+            Block(2, {1000, 420}, {1000, 601}, 1, Line(1 Or 4, PacText("Left in italics"))),
+            Block(3, {1234, 5624}, {1234, 5824}, 11, Line(0, PacText("Right")))))
         Import("mnuImportPACFileLatin", fileName)
 
         Assert.Equal({"ImportPACFile 2"}, events)
-        AssertSubtitle(0, "Señor <is>" & vbCrLf & "here", "10000112", "10000312", 1, 10)
+        AssertSubtitle(0, "Voilà l'été" & vbCrLf & "Señor <is>", "10000112", "10000312", 1, 10)
         AssertSubtitle(1, "<Left in italics>", "10000420", "10000601", 0, 1)
         AssertSubtitle(2, "Right", "12345624", "12345824", 2, 11)
-        Dim last As Subtitle = ctl.SubHolder(2)
-        Assert.Equal({"Right", "12345624", "12345824"}, {last.Text, last.TimeIn, last.TimeOut})
-        Assert.Equal({2, 11}, {last.Alignment, last.Row})
     End Sub
 
     <Fact>
     Public Sub PacImportReadsTheLanguageChosenInTheMenu()
-        Dim fileName As String = File("cyrillic.pac", Pac(Block(1, {1000, 0}, {1000, 200}, 10, Line(2, Encoding.GetEncoding(1251).GetBytes("Привет")))))
+        ' In the Cyrillic page a letter sits on the key that types it on a Russian keyboard.
+        Dim fileName As String = File("cyrillic.pac", Pac(Block(1, {1000, 0}, {1000, 200}, 11, Line(1, PacText("Ghbdtn")), Line(1, PacText("K.,k. nt,z")))))
         Import("mnuImportPACFileCyrillic", fileName)
-        Assert.Equal("Привет", ctl.SubtitleText(0))
+        AssertSubtitle(0, "Привет" & vbCrLf & "Люблю тебя", "10000000", "10000200", 0, 11)
         Import("mnuImportPACFileLatin", fileName)
-        Assert.Equal("Ïðèâåò", ctl.SubtitleText(0))
+        Assert.Equal("Ghbdtn" & vbCrLf & "K.,k. nt,z", ctl.SubtitleText(0))
         Assert.Equal({"ImportPACFile 0", "ImportPACFile 0"}, events)
+    End Sub
+
+    <Fact>
+    Public Sub PacImportOfAFileThatIsNotPacSaysSoAndKeepsTheSubtitles()
+        ctl.FileImportSRT(File("a.srt", Encoding.UTF8.GetBytes(Srt)), Encoding.UTF8)
+        Dim fileName As String = File("notes.pac", Encoding.ASCII.GetBytes("Some notes, renamed" & vbCrLf))
+        Import("mnuImportPACFileLatin", fileName)
+        Assert.Equal({"ImportSRTFile 1", "MsgBox " & fileName & " is not a PAC file.", "ImportPACFile -1"}, events)
+        Assert.Equal("Bye", ctl.SubtitleText(1))
+    End Sub
+
+    <Fact>
+    Public Sub SubHolderGivesAnSrtImportThatFollowsAPacImport()
+        Import("mnuImportPACFileLatin", File("one.pac", Pac(Block(1, {1000, 0}, {1000, 200}, 10, Line(2, PacText("PAC"))))))
+        ctl.FileImportSRT(File("a.srt", Encoding.UTF8.GetBytes(Srt)), Encoding.UTF8)
+        Assert.Equal(ctl.SubtitleText(0), ctl.SubHolder(0).Text)
     End Sub
 
     <Fact>
     Public Sub PacImportReadsUnicodeTextInAnyLanguage()
         Dim utf8 As Byte() = New Byte() {&H1F, &HEF, &HBB, &HBF}.Concat(Encoding.UTF8.GetBytes("Ελλάδα")).Concat(New Byte() {&HFF, &H2E}).ToArray()
         Dim utf16 As Byte() = New Byte() {&H1F, AscW("W"c), AscW("1"c), AscW("6"c), AscW("."c)}.Concat(Encoding.Unicode.GetBytes("日本")).ToArray()
-        Import("mnuImportPACFileLatin", File("unicode.pac", Pac(Block(1, {1000, 0}, {1000, 200}, 10, Line(2, Latin.GetBytes("Hi ").Concat(utf8).ToArray()), Line(2, utf16)))))
+        Import("mnuImportPACFileLatin", File("unicode.pac", Pac(Block(1, {1000, 0}, {1000, 200}, 10, Line(2, PacText("Hi ").Concat(utf8).ToArray()), Line(2, utf16)))))
         Assert.Equal("Hi Ελλάδα." & vbCrLf & "日本", ctl.SubtitleText(0))
     End Sub
 

@@ -655,7 +655,7 @@ Partial Public Class InteropSubtitleHolder
 
     ReadOnly Property SubHolder( ByVal index As Integer) As Subtitle
         Get
-            Return files.m_Subtitle(Index)
+            Return files.SubtitleAt(Index)
         End Get
     End Property
 

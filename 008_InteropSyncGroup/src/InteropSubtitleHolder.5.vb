@@ -104,7 +104,7 @@ Partial Public Class InteropSubtitleHolder
         Dim enc As System.Text.Encoding = System.Text.Encoding.Default
         ' *** Detect byte order mark if any - otherwise assume default
         Dim buffer(4) As Byte
-        Dim file As New IO.FileStream(srcFile, IO.FileMode.Open)
+        Dim file As New IO.FileStream(srcFile, IO.FileMode.Open, IO.FileAccess.Read)
         file.Read(buffer, 0, 5)
         file.Close()
         If buffer(0) = &HEF AndAlso buffer(1) = &HBB AndAlso buffer(2) = &HBF Then

@@ -20,7 +20,9 @@ Friend NotInheritable Class files
     ''' <summary>Vertical position: the screen row the subtitle starts on.</summary>
     Public Shared m_SubtitleRow() As Integer
 
-    ''' <summary>Each subtitle as one object, filled by the PAC import.</summary>
-    Public Shared m_Subtitle() As Subtitle
+    ''' <summary>The subtitle at index, from the five arrays.</summary>
+    Public Shared Function SubtitleAt(ByVal index As Integer) As Subtitle
+        Return New Subtitle With {.Text = m_SubtitleText(index), .TimeIn = m_SubtitleTimeIn(index), .TimeOut = m_SubtitleTimeOut(index), .Alignment = m_SubtitleAlignment(index), .Row = m_SubtitleRow(index)}
+    End Function
 
 End Class

@@ -80,6 +80,11 @@ Public Class RichTextBoxKeysTests
             rich.SelLength = 5
             Assert.False(rich.SelItalic)
             Assert.Equal("plain word", rich.Text)
+
+            ' A selection in two fonts has no single font: Ctrl+B still makes all of it bold.
+            rich.SelLength = 10
+            Press(rich, Keys.B Or Keys.Control)
+            Assert.True(rich.SelBold)
         End Using
     End Sub
 

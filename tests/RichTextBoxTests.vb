@@ -62,6 +62,17 @@ Public Class RichTextBoxTests
         box.Clear()
         Assert.Equal("", box.Text)
         Assert.Equal(CShort(HorizontalAlignment.Center), box.SelAlignment)
+
+        ' A selection in several fonts takes the new size and name all the same.
+        box.Text = "one two"
+        SelectRange(0, 3)
+        box.SelFontSize = 20
+        SelectRange(0, 5)
+        box.SelFontSize = 12
+        Assert.Equal(12.0!, box.SelFontSize)
+        SelectRange(0, 7)
+        box.SelFontName = "Courier New"
+        Assert.Equal(New Font("Courier New", 10).Name, box.SelFontName)
     End Sub
 
     <Fact>

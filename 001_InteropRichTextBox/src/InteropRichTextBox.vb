@@ -275,7 +275,7 @@ Partial Public Class InteropRichTextBox
                     e.SuppressKeyPress = True
 
                 Case Keys.B
-                    If Me.RichTextBox1.SelectionFont.Bold = True Then
+                    If SelectionBaseFont.Bold = True Then
                         MakeBold(False)
                     Else
                         MakeBold(True)
@@ -284,7 +284,7 @@ Partial Public Class InteropRichTextBox
                     e.SuppressKeyPress = True
 
                 Case Keys.I
-                    If Me.RichTextBox1.SelectionFont.Italic = True Then
+                    If SelectionBaseFont.Italic = True Then
                         MakeItalic(False)
                     Else
                         MakeItalic(True)
@@ -293,7 +293,7 @@ Partial Public Class InteropRichTextBox
                     e.SuppressKeyPress = True
 
                 Case Keys.U
-                    If Me.RichTextBox1.SelectionFont.Underline = True Then
+                    If SelectionBaseFont.Underline = True Then
                         MakeUnderline(False)
                     Else
                         MakeUnderline(True)
@@ -520,6 +520,16 @@ Partial Public Class InteropRichTextBox
         End Set
     End Property
 
+    ''' <summary>
+    ''' The font that formatting of the selection starts from: the selection's own, or the control's
+    ''' font when the selection spans several fonts and so has none.
+    ''' </summary>
+    Private ReadOnly Property SelectionBaseFont() As Font
+        Get
+            Return If(Me.RichTextBox1.SelectionFont, Me.RichTextBox1.Font)
+        End Get
+    End Property
+
     Public Property SelFontSize() As Single
         Get
             ' The size is rounded to a whole number, for example 14.25 to 14. CShort rounds halves
@@ -527,7 +537,7 @@ Partial Public Class InteropRichTextBox
             Return CShort(Me.RichTextBox1.SelectionFont.Size)
         End Get
         Set(ByVal Value As Single)
-            Me.RichTextBox1.SelectionFont = New Font(Me.RichTextBox1.SelectionFont.FontFamily, Value, Me.RichTextBox1.SelectionFont.Style)
+            Me.RichTextBox1.SelectionFont = New Font(SelectionBaseFont.FontFamily, Value, SelectionBaseFont.Style)
         End Set
     End Property
 
@@ -537,10 +547,11 @@ Partial Public Class InteropRichTextBox
         End Get
         Set(ByVal value As String)
             ' The family is taken from the font GDI+ resolved for the name, and size and style
-            ' from the current selection.
-            Dim tempFont As New Font(value, Me.RichTextBox1.SelectionFont.Size, Me.RichTextBox1.SelectionFont.Style)
-            Dim lsFont As New Font(tempFont.FontFamily, Me.RichTextBox1.SelectionFont.Size, Me.RichTextBox1.SelectionFont.Style)
-            Me.RichTextBox1.SelectionFont = lsFont
+            ' from the selection's base font.
+            Using tempFont As New Font(value, SelectionBaseFont.Size, SelectionBaseFont.Style)
+                Dim lsFont As New Font(tempFont.FontFamily, SelectionBaseFont.Size, SelectionBaseFont.Style)
+                Me.RichTextBox1.SelectionFont = lsFont
+            End Using
         End Set
     End Property
 
@@ -572,12 +583,12 @@ Partial Public Class InteropRichTextBox
         Set(ByVal value As Boolean)
             Dim fntstyle As FontStyle
             If value = True Then
-                fntstyle = Me.RichTextBox1.SelectionFont.Style Or FontStyle.Bold
+                fntstyle = SelectionBaseFont.Style Or FontStyle.Bold
             Else
-                fntstyle = Me.RichTextBox1.SelectionFont.Style And (Not FontStyle.Bold)
+                fntstyle = SelectionBaseFont.Style And (Not FontStyle.Bold)
             End If
 
-            Me.RichTextBox1.SelectionFont = New Font(Me.RichTextBox1.SelectionFont, fntstyle)
+            Me.RichTextBox1.SelectionFont = New Font(SelectionBaseFont, fntstyle)
         End Set
     End Property
 
@@ -588,12 +599,12 @@ Partial Public Class InteropRichTextBox
         Set(ByVal value As Boolean)
             Dim fntstyle As FontStyle
             If value = True Then
-                fntstyle = Me.RichTextBox1.SelectionFont.Style Or FontStyle.Italic
+                fntstyle = SelectionBaseFont.Style Or FontStyle.Italic
             Else
-                fntstyle = Me.RichTextBox1.SelectionFont.Style And (Not FontStyle.Italic)
+                fntstyle = SelectionBaseFont.Style And (Not FontStyle.Italic)
             End If
 
-            Me.RichTextBox1.SelectionFont = New Font(Me.RichTextBox1.SelectionFont, fntstyle)
+            Me.RichTextBox1.SelectionFont = New Font(SelectionBaseFont, fntstyle)
         End Set
     End Property
 
@@ -604,12 +615,12 @@ Partial Public Class InteropRichTextBox
         Set(ByVal value As Boolean)
             Dim fntstyle As FontStyle
             If value = True Then
-                fntstyle = Me.RichTextBox1.SelectionFont.Style Or FontStyle.Underline
+                fntstyle = SelectionBaseFont.Style Or FontStyle.Underline
             Else
-                fntstyle = Me.RichTextBox1.SelectionFont.Style And (Not FontStyle.Underline)
+                fntstyle = SelectionBaseFont.Style And (Not FontStyle.Underline)
             End If
 
-            Me.RichTextBox1.SelectionFont = New Font(Me.RichTextBox1.SelectionFont, fntstyle)
+            Me.RichTextBox1.SelectionFont = New Font(SelectionBaseFont, fntstyle)
         End Set
     End Property
 
@@ -665,7 +676,7 @@ Partial Public Class InteropRichTextBox
         Set(ByVal value As String)
             ' The new control font takes its style from the selection, not from the current
             ' control font.
-            Dim fntstyle As FontStyle = Me.RichTextBox1.SelectionFont.Style
+            Dim fntstyle As FontStyle = SelectionBaseFont.Style
             Me.RichTextBox1.Font = New Font(value, Me.RichTextBox1.Font.Size, fntstyle)
         End Set
     End Property
@@ -675,7 +686,7 @@ Partial Public Class InteropRichTextBox
             Return Me.RichTextBox1.Font.Size
         End Get
         Set(ByVal value As Single)
-            Dim fntstyle As FontStyle = Me.RichTextBox1.SelectionFont.Style
+            Dim fntstyle As FontStyle = SelectionBaseFont.Style
             Me.RichTextBox1.Font = New Font(Me.RichTextBox1.Font.Name, value, fntstyle)
         End Set
     End Property
@@ -784,34 +795,34 @@ Partial Public Class InteropRichTextBox
     Public Sub MakeBold(ByVal value As Boolean)
         Dim fntstyle As FontStyle
         If value = True Then
-            fntstyle = Me.RichTextBox1.SelectionFont.Style Or FontStyle.Bold
+            fntstyle = SelectionBaseFont.Style Or FontStyle.Bold
         Else
-            fntstyle = Me.RichTextBox1.SelectionFont.Style And (Not FontStyle.Bold)
+            fntstyle = SelectionBaseFont.Style And (Not FontStyle.Bold)
         End If
 
-        Me.RichTextBox1.SelectionFont = New Font(Me.RichTextBox1.SelectionFont, fntstyle)
+        Me.RichTextBox1.SelectionFont = New Font(SelectionBaseFont, fntstyle)
     End Sub
 
     Public Sub MakeItalic(ByVal value As Boolean)
         Dim fntstyle As FontStyle
         If value = True Then
-            fntstyle = Me.RichTextBox1.SelectionFont.Style Or FontStyle.Italic
+            fntstyle = SelectionBaseFont.Style Or FontStyle.Italic
         Else
-            fntstyle = Me.RichTextBox1.SelectionFont.Style And (Not FontStyle.Italic)
+            fntstyle = SelectionBaseFont.Style And (Not FontStyle.Italic)
         End If
 
-        Me.RichTextBox1.SelectionFont = New Font(Me.RichTextBox1.SelectionFont, fntstyle)
+        Me.RichTextBox1.SelectionFont = New Font(SelectionBaseFont, fntstyle)
     End Sub
 
     Public Sub MakeUnderline(ByVal value As Boolean)
         Dim fntstyle As FontStyle
         If value = True Then
-            fntstyle = Me.RichTextBox1.SelectionFont.Style Or FontStyle.Underline
+            fntstyle = SelectionBaseFont.Style Or FontStyle.Underline
         Else
-            fntstyle = Me.RichTextBox1.SelectionFont.Style And (Not FontStyle.Underline)
+            fntstyle = SelectionBaseFont.Style And (Not FontStyle.Underline)
         End If
 
-        Me.RichTextBox1.SelectionFont = New Font(Me.RichTextBox1.SelectionFont, fntstyle)
+        Me.RichTextBox1.SelectionFont = New Font(SelectionBaseFont, fntstyle)
     End Sub
 
     Public Sub LoadFile(ByVal fileName As String)

@@ -63,7 +63,7 @@ Public Class ListViewTests
     End Sub
 
     <Fact>
-    Public Sub AddingAColumnResetsTheOthersToSortAscendingFirst()
+    Public Sub AddingAColumnKeepsTheOthersSortStates()
         Fill("b|2|y", "a|3|x", "c|1|z")
         Raise(lv, "OnColumnClick", New ColumnClickEventArgs(0))
         Assert.Equal("c,b,a", Column(0))
@@ -133,6 +133,8 @@ Public Class ListViewTests
         AddHandler list.KeyUp, Sub(code As Short, shift As Short) events.Add("KeyUp " & code & " " & shift)
         AddHandler list.MouseDown, Sub() events.Add("MouseDown")
 
+        ' Enter with no row selected reports nothing.
+        Raise(lv, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         list.Selected(1) = True
         Raise(lv, "OnClick", EventArgs.Empty)
         Raise(lv, "OnDoubleClick", EventArgs.Empty)
@@ -146,6 +148,11 @@ Public Class ListViewTests
 
         Assert.Equal({"SelectedIndexChanged", "Click", "DblClick 1", "ItemChecked 0", "EnterPressed 4",
                       "EscPressed", "KeyUp 65 -1", "MouseDown"}, events)
+
+        ' Nor does Enter on a row whose first column holds no row number.
+        list.SetItemText(1, 0, "Five")
+        Raise(lv, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.Equal(8, events.Count)
     End Sub
 
 End Class

@@ -609,9 +609,8 @@ Partial Public Class InteropListViewControl
     ''' <param name="width">Initial column width </param>
     Public Sub AddColumn(ByVal text As String, ByVal width As Integer)
         lv.Columns.Add(text, width)
-        ' ReDim without Preserve refills the whole array with None (0), so every earlier column's
-        ' next click sorts Ascending again. Only the new column starts at Ascending.
-        ReDim ColumnSortOrder(lv.Columns.Count - 1)
+        ' Earlier columns keep their sort state; the new column starts at Ascending.
+        ReDim Preserve ColumnSortOrder(lv.Columns.Count - 1)
         ColumnSortOrder(lv.Columns.Count - 1) = SortOrder.Ascending
     End Sub
 
@@ -795,10 +794,11 @@ Partial Public Class InteropListViewControl
 
     Private Sub lv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lv.KeyDown
 
-        If e.KeyCode = Keys.Enter Then
-            ' The first column's text must be a 1-based integer row number; "5" is reported as
-            ' index 4. This needs at least one selected item.
-            RaiseEvent EnterPressed(CInt(lv.SelectedItems(0).Text) - 1)
+        Dim rowNumber As Integer
+        ' The first column's text is a 1-based integer row number; "5" is reported as index 4.
+        ' With no row selected, or no row number in the first column, Enter reports nothing.
+        If e.KeyCode = Keys.Enter AndAlso lv.SelectedItems.Count > 0 AndAlso Integer.TryParse(lv.SelectedItems(0).Text, rowNumber) Then
+            RaiseEvent EnterPressed(rowNumber - 1)
         End If
 
 

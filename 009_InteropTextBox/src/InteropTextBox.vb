@@ -936,7 +936,7 @@ Public Class InteropTextBox
 
         ' EM_LINELENGTH takes a character index, not a line number, so the start index found
         ' above is passed. The length it returns leaves out the line break.
-        Ret = SendMessageW(TextBox1.Handle, EM_LINELENGTH,
+        Ret = SendMessage(TextBox1.Handle, EM_LINELENGTH,
                            New IntPtr(Index),
                            IntPtr.Zero)
         Length = Ret.ToInt32

@@ -187,12 +187,15 @@ Public Class ToolStripTests
     End Sub
 
     <Fact>
-    Public Sub LoadLayoutWithNothingSavedLeavesTheToolbarAsItStands()
+    Public Sub LoadLayoutWithNothingSavedOrAGoneNameKeepsEveryButton()
         Dim ctl As New Tool()
         Using host As Form = Site(ctl)
             Dim strip As ToolStrip = Child(Of ToolStrip)(ctl, "ToolStripMain")
             Dim designed As String() = Names(strip)
-            For Each saved As Specialized.StringCollection In {Nothing, New Specialized.StringCollection()}
+            Dim withGone As New Specialized.StringCollection()
+            withGone.AddRange(designed)
+            withGone.Insert(1, "Gone")      ' Saved by a version that had a button no longer here.
+            For Each saved As Specialized.StringCollection In {Nothing, New Specialized.StringCollection(), withGone}
                 Settings()("ToolbarItems") = saved
                 ctl.LoadLayout()
                 Assert.Equal(designed, Names(strip))

@@ -22,7 +22,7 @@ Partial Public Class InteropToolStripControl
             If valArgs.Cancel AndAlso Not Me.ActiveControl Is Nothing Then
                 'Still raising events, but refocus the control if required
                 Me.ActiveControl.Focus()
-            Else
+            ElseIf Not valArgs.Cancel Then
                 Me.OnValidated(e)
             End If
         End If
@@ -39,7 +39,7 @@ Partial Public Class InteropToolStripControl
     Public Sub RemoveMenuItem(ByVal menuItemName As String)
         Try
 
-            For Each item As ToolStripItem In cmFiles.Items
+            For Each item As ToolStripItem In New ArrayList(cmFiles.Items)
                 ' Matching is by Name, which AddMenuItem sets to the caption.
                 If item.Name = menuItemName Then
                     cmFiles.Items.Remove(item)
@@ -220,6 +220,7 @@ Partial Public Class InteropToolStripControl
 
         ToolStripMain.Capture = False
         strChanges = GetWebChangesFile()
+        If strChanges Is Nothing Then Return
         If MsgBox(strChanges & vbCrLf & vbCrLf & "Do you want to update now?", MsgBoxStyle.Information Or MsgBoxStyle.OkCancel, "Update Spot") = MsgBoxResult.Ok Then
             RaiseEvent UpdateButtonClicked()
         End If
@@ -270,6 +271,8 @@ Partial Public Class InteropToolStripControl
         Else
             GetDisplayFont = False
         End If
+        DisplayFont.Dispose()
+        fDialog.Dispose()
     End Function
 
     Private Sub ToolStripMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ToolStripMain.MouseDown
@@ -322,9 +325,9 @@ Partial Public Class InteropToolStripControl
         ' moved, not copied.
         ToolStripMain.Items.Clear()
         For Each key In My.Settings.ToolbarItems
-            ' A saved name with no matching item makes the lookup throw. Items whose names are not
-            ' in the saved list stay off the strip.
-            If key <> String.Empty Then ToolStripMain.Items.Add(table.Item(key))
+            ' A saved name with no matching item is skipped. Items whose names are not in the saved
+            ' list stay off the strip.
+            If key <> String.Empty AndAlso table.ContainsKey(key) Then ToolStripMain.Items.Add(table.Item(key))
         Next
     End Sub
 
@@ -515,7 +518,7 @@ Partial Public Class InteropToolStripControl
         Dim s As IO.Stream
         Dim FileSize As Long
         Dim data() As Byte
-        Dim writeStream As IO.FileStream
+        Dim writeStream As IO.FileStream = Nothing
 
         ' This sets TLS 1.2 for every later request in the process, not just this one.
         System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
@@ -544,6 +547,7 @@ Partial Public Class InteropToolStripControl
                 System.Windows.Forms.Application.DoEvents()
             Loop
         Catch ex As Exception
+            s.Close()
             MsgBox("Cannot read from server: " & ex.Message, MsgBoxStyle.Critical)
             Return False
         End Try
@@ -560,6 +564,8 @@ Partial Public Class InteropToolStripControl
             s.Close()
             writeStream.Close()
         Catch ex As Exception
+            s.Close()
+            If writeStream IsNot Nothing Then writeStream.Close()
             MsgBox("Cannot save temporary version file to disk: " & ex.Message, MsgBoxStyle.Critical)
             Return False
         End Try
@@ -593,7 +599,7 @@ Partial Public Class InteropToolStripControl
         Dim s As IO.Stream
         Dim FileSize As Long
         Dim data() As Byte
-        Dim writeStream As IO.FileStream
+        Dim writeStream As IO.FileStream = Nothing
         Dim strResultString As String
 
         System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
@@ -604,9 +610,9 @@ Partial Public Class InteropToolStripControl
             FileSize = response.ContentLength
         Catch ex As Exception
             MsgBox("Cannot connect to server", MsgBoxStyle.Critical, ex.Message)
-            ' Every failure path shows an error box and returns False, which is converted to the
-            ' string "False".
-            Return False
+            ' Every failure path shows an error box and returns Nothing, so the caller can tell it
+            ' from an empty change list.
+            Return Nothing
         End Try
 
         Dim buffer(8191) As Byte
@@ -620,8 +626,9 @@ Partial Public Class InteropToolStripControl
                 System.Windows.Forms.Application.DoEvents()
             Loop
         Catch ex As Exception
+            s.Close()
             MsgBox("Cannot read from server: " & ex.Message, MsgBoxStyle.Critical)
-            Return False
+            Return Nothing
         End Try
         data = received.ToArray()
         offset = data.Length
@@ -634,8 +641,10 @@ Partial Public Class InteropToolStripControl
             s.Close()
             writeStream.Close()
         Catch ex As Exception
+            s.Close()
+            If writeStream IsNot Nothing Then writeStream.Close()
             MsgBox("Cannot save temporary version file to disk: " & ex.Message, MsgBoxStyle.Critical)
-            Return False
+            Return Nothing
         End Try
 
 

@@ -172,6 +172,7 @@ Public Class SyncGroupTests
         AddHandler ctl.ItalicButtonClicked, Sub() events.Add("ItalicButtonClicked")
         AddHandler ctl.OutlineButtonClicked, Sub() events.Add("OutlineButtonClicked")
         AddHandler ctl.OpenButtonClicked, Sub() events.Add("OpenButtonClicked")
+        AddHandler ctl.SaveButtonClicked, Sub() events.Add("SaveButtonClicked")
         AddHandler ctl.ToolsDropDownButtonClicked, Sub() events.Add("ToolsDropDownButtonClicked")
         AddHandler ctl.RowDropDownClicked, Sub(name As String) events.Add("RowDropDownClicked " & name)
         AddHandler ctl.ColorDropDownClicked, Sub(name As String) events.Add("ColorDropDownClicked " & name)
@@ -191,6 +192,7 @@ Public Class SyncGroupTests
         Click(toolbar, "Italicise", "ItalicButtonClicked")
         Click(toolbar, "Outline", "OutlineButtonClicked")
         Click(toolbar, "btnOpen", "OpenButtonClicked")
+        Click(toolbar, "btnSave", "SaveButtonClicked")
         Click(toolbar, "btnTools", "ToolsDropDownButtonClicked")
         Choose("Row", "cmRow", "Row3", "RowDropDownClicked Row3")
         Choose("Color", "cmColor", "Red", "ColorDropDownClicked Red")
@@ -324,6 +326,19 @@ Public Class SyncGroupTests
         Assert.Null(ctl.SubtitleText(1))
         Assert.Equal("Bye", ctl.SubtitleText(2))
         Assert.Equal("10000500", ctl.SubtitleTimeOut(2))
+    End Sub
+
+    <Fact>
+    Public Sub CustomOneImportOfAFileInUseSaysSoAndKeepsTheSubtitles()
+        Import("mnuImportCustomOneTextFile", File("custom.txt", Encoding.Unicode.GetBytes(CustomOne)))
+        Dim fileName As String = File("busy.txt", Encoding.Unicode.GetBytes(CustomOne))
+        Using busy As New FileStream(fileName, FileMode.Open, FileAccess.ReadWrite, FileShare.None)  ' held by another program
+            Import("mnuImportCustomOneTextFile", fileName)
+        End Using
+        Assert.Equal(3, events.Count)
+        Assert.Contains(fileName, events(1))
+        Assert.Equal({"ImportCustomTextOneFile 2", "ImportCustomTextOneFile -1"}, {events(0), events(2)})
+        Assert.Equal("Bye", ctl.SubtitleText(2))
     End Sub
 
     '---------------------------------------------------------------------------------------------

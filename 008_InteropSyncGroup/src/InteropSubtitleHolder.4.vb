@@ -44,7 +44,7 @@ Partial Public Class InteropSubtitleHolder
         RaiseEvent OpenDropDownClicked(e.ClickedItem.Name)
     End Sub
 
-    Private Sub btnSave_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) 
+    Private Sub btnSave_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) handles btnSave.ButtonClick
         RaiseEvent SaveButtonClicked()
     End Sub
 
@@ -111,7 +111,7 @@ Partial Public Class InteropSubtitleHolder
         if e.X > Italicise.ButtonBounds.Width then
             Dim dMenuLocate As New Point(Italicise.Bounds.X, Italicise.Bounds.Y)
             dMenuLocate = ToolStripMain.PointToScreen(dMenuLocate)
-            cmItalic.Show(dMenuLocate.X, dMenuLocate.Y + Outline.Bounds.Height - 1)
+            cmItalic.Show(dMenuLocate.X, dMenuLocate.Y + Italicise.Bounds.Height - 1)
         End if
             
             
@@ -522,7 +522,7 @@ Partial Public Class InteropSubtitleHolder
 
     Public Property RightToLeft As Integer
         Get
-            return txtSyncLast.RightToLeft <> System.Windows.Forms.RightToLeft.No
+            return txtSyncLast.RightToLeft
         End Get
         Set(ByVal value As Integer)
             txtSyncLast.RightToLeft = value

@@ -88,7 +88,9 @@ Partial Public Class InteropSubtitleHolder
                 RaiseEvent ImportCustomTextOneFile((files.m_SubtitleText.Length - 1))
 
             Catch ex As Exception
-
+                ' A failure is reported in a message box, and -1 tells the host nothing was imported.
+                MsgBox(ex.Message)
+                RaiseEvent ImportCustomTextOneFile(-1)
             End Try
 
         End If
@@ -110,9 +112,9 @@ Partial Public Class InteropSubtitleHolder
         If buffer(0) = &HEF AndAlso buffer(1) = &HBB AndAlso buffer(2) = &HBF Then
             enc = System.Text.Encoding.UTF8
         ElseIf buffer(0) = &HFE AndAlso buffer(1) = &HFF Then
-            enc = System.Text.Encoding.Unicode
+            enc = System.Text.Encoding.BigEndianUnicode
         ElseIf buffer(0) = 0 AndAlso buffer(1) = 0 AndAlso buffer(2) = &HFE AndAlso buffer(3) = &HFF Then
-            enc = System.Text.Encoding.UTF32
+            enc = New System.Text.UTF32Encoding(True, True)
         ElseIf buffer(0) = &H2B AndAlso buffer(1) = &H2F AndAlso buffer(2) = &H76 Then
             enc = System.Text.Encoding.UTF7
         ElseIf buffer(0) = &HFE AndAlso buffer(1) = &HFF Then

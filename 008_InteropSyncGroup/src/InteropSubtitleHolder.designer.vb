@@ -68,7 +68,7 @@ Partial Class InteropSubtitleHolder
         Me.Color = New System.Windows.Forms.ToolStripDropDownButton
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
         Me.btnOpen = New System.Windows.Forms.ToolStripSplitButton
-        Me.btnSave = New System.Windows.Forms.ToolStripDropDownButton
+        Me.btnSave = New System.Windows.Forms.ToolStripSplitButton
         Me.btnTools = New System.Windows.Forms.ToolStripDropDownButton
         Me.btnFontSize = New System.Windows.Forms.ToolStripDropDownButton
         Me.FontSize8 = New System.Windows.Forms.ToolStripMenuItem

@@ -81,10 +81,10 @@ Partial Public Class InteropSubtitleHolder
     Friend WithEvents mnuSaveToMemory As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuImportSRTFile As System.Windows.Forms.ToolStripMenuItem
     ''' <summary>
-    ''' A drop-down button like Row, not a split button, so pressing it opens the save menu rather
-    ''' than firing a separate main action.
+    ''' A split button like btnOpen: a click on the main part raises SaveButtonClicked, and the save
+    ''' menu gives the other save actions.
     ''' </summary>
-    Friend WithEvents btnSave As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnSave As System.Windows.Forms.ToolStripSplitButton
     Friend WithEvents mnuImportCustomOneTextFile As System.Windows.Forms.ToolStripMenuItem
     ''' <summary>
     ''' Also a split button, with the same split between a click on the main part and a click on a

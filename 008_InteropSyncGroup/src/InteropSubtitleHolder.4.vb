@@ -44,7 +44,7 @@ Partial Public Class InteropSubtitleHolder
         RaiseEvent OpenDropDownClicked(e.ClickedItem.Name)
     End Sub
 
-    Private Sub btnSave_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) handles btnSave.ButtonClick
+    Private Sub btnSave_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.ButtonClick
         RaiseEvent SaveButtonClicked()
     End Sub
 

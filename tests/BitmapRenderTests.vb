@@ -166,6 +166,45 @@ Public Class BitmapRenderTests
     End Sub
 
     <Fact>
+    Public Sub Make24And32BitReturnTheSourcePictureInTheirFormat()
+        Using source As New Bitmap(6, 4, PixelFormat.Format32bppArgb)
+            source.SetPixel(5, 3, Color.Red)
+            Using rgb As Bitmap = InteropBitmapRender.Bitmaps.Make24BitRGB(source), argb As Bitmap = InteropBitmapRender.Bitmaps.Make32BitARGB(rgb)
+                Assert.Equal(PixelFormat.Format24bppRgb, rgb.PixelFormat)
+                Assert.Equal(PixelFormat.Format32bppArgb, argb.PixelFormat)
+                Assert.Equal(Color.Red.ToArgb(), argb.GetPixel(5, 3).ToArgb())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Make8BitPngReturnsTheSourcePicture()
+        Dim source As New Bitmap(6, 4, PixelFormat.Format32bppArgb)
+        source.SetPixel(5, 3, Color.Red)
+        Using eightBit As Bitmap = InteropBitmapRender.Bitmaps.Make8BitPNG(source)
+            Assert.Equal(Color.Red.ToArgb(), eightBit.GetPixel(5, 3).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BlurOfARegionMatchesTheWholeBlurInsideIt()
+        Dim kernel As InteropBitmapRender.Bitmaps.Matrix
+        kernel.SetAll(4)
+        Using whole As New Bitmap(16, 12, PixelFormat.Format32bppArgb), region As New Bitmap(16, 12, PixelFormat.Format32bppArgb)
+            whole.SetPixel(4, 5, Color.White)
+            region.SetPixel(4, 5, Color.White)
+            InteropBitmapRender.Bitmaps.BlurBitmapSrc32(whole, kernel)
+            ' The region's 3x3 windows start at (1, 2), six across and six down.
+            InteropBitmapRender.Bitmaps.BlurBitmapSrc32(region, kernel, 1, 2, 6, 6)
+            For y As Integer = 0 To 11
+                For x As Integer = 0 To 15
+                    Assert.Equal(whole.GetPixel(x, y).ToArgb(), region.GetPixel(x, y).ToArgb())
+                Next
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ThreadSaversSaveTheGivenBitmapInTheCurrentFormatAndDisposeIt()
         m_render.FileExtension = ".bmp"
         For Each saver As ParameterizedThreadStart In {New ParameterizedThreadStart(AddressOf m_render.SaveTheBitmap), New ParameterizedThreadStart(AddressOf m_render.SaveBlankBitmap)}

@@ -148,7 +148,7 @@ Public Module Bitmaps
 
         Dim newA As Integer
 
-        For j = 0 To bByteSize - 1 - 4 Step 4
+        For j = 0 To bByteSize - 4 Step 4
             ' Only pixels whose alpha exactly equals alphaIn are recoloured to borderColor; the
             ' bitmap is edited in place and returned.
             If pixels(j + 3) = alphaIn Then
@@ -192,9 +192,8 @@ Public Module Bitmaps
         g.DrawImage(b, 0, 0, b.Width, b.Height)
 
         g.Dispose()
-        saveJpeg2.Dispose()
 
-        Return b
+        Return saveJpeg2
     End Function
     Public Function Make32BitARGB(b As Bitmap) As Bitmap
         ' This will make up for the undocumented (GDI+) feature of '4' byte boundaries,
@@ -208,22 +207,15 @@ Public Module Bitmaps
         g.DrawImage(b, 0, 0, b.Width, b.Height)
 
         g.Dispose()
-        saveJpeg2.Dispose()
 
-        Return b
+        Return saveJpeg2
     End Function
     Public Function Make8BitPNG(b As Bitmap) As Bitmap
         ' This will make up for the undocumented (GDI+) feature of '4' byte boundaries,
         ' where data may be skipped (r,g,b) if the width of the image is not divisible by four
-        Dim savePng As New Bitmap(b.Width, b.Height, PixelFormat.Format8bppIndexed)
-        Dim g As Graphics = Graphics.FromImage(b)
+        ' No Graphics can be made from an indexed bitmap, so b is cloned into the 8-bit format.
+        Dim savePng As Bitmap = b.Clone(New Rectangle(0, 0, b.Width, b.Height), PixelFormat.Format8bppIndexed)
 
-        ' This replaces the current index and allows the entire image to be displayed
-        ' after setting the new (empty) view pixel format:
-        ' ie. g.DrawImageUnscaled(saveJpeg2, 0, 0)
-        g.DrawImage(savePng, 0, 0, b.Width, b.Height)
-
-        g.Dispose()
         ' b is disposed here, so callers must not use it after this call.
         b.Dispose()
 
@@ -254,8 +246,6 @@ Public Module Bitmaps
         Dim pixelsSrc(0 To bByteSize - 1) As Byte
         Marshal.Copy(bScan0Src, pixelsSrc, 0, bByteSize)
 
-        ' Total width of data for a single line
-        Dim newLine As Integer = n - ((b.Width - 2) * 4)
         ' Default bounds stop two pixels short because the window reaches two pixels right and two
         ' rows down; the outer ring keeps its copied values.
         Dim loopTo_Width As Integer = b.Width - 2
@@ -264,6 +254,8 @@ Public Module Bitmaps
         Dim idx As Integer = CType((yStart * b.Width * 4) + (xStart * 4), Integer)
         If xWidth > 0 Then loopTo_Width = xStart + xWidth
         If yHeight > 0 Then loopTo_Height = yStart + yHeight
+        ' Bytes from the end of one row's windows to the start of the next row's
+        Dim newLine As Integer = n - ((loopTo_Width - xStart) * 4)
 
         SyncLock SyncLockBitmaps
 
@@ -316,6 +308,7 @@ Public Module Bitmaps
             ' unlock bitmap bits
             b.UnlockBits(bDataDest)
             bNew.UnlockBits(bDataSrc)
+            bNew.Dispose()
 
         End SyncLock
 
@@ -398,7 +391,7 @@ Public Module Bitmaps
         SyncLock SyncLockBitmaps
             ' pixels2 is read with the same offsets as pixels, so bColorTwo must be at least as
             ' large as bColorOne.
-            For j = 0 To bByteSize - 1 - 4 Step 4
+            For j = 0 To bByteSize - 4 Step 4
 
                 ' XOR the colour values of both Bitmaps
                 pixelsNew(j + bIndex) = pixels(j + bIndex) Xor pixels2(j + bIndex)
@@ -448,7 +441,7 @@ Public Module Bitmaps
 
         Dim j As Integer, c As Color
 
-        For j = 0 To bByteSize - 1 - 4 Step 4
+        For j = 0 To bByteSize - 4 Step 4
             c = Color.FromArgb(pixels(j + rIndex), pixels(j + gIndex), pixels(j + bIndex))
             ' A pixel is replaced only when every channel differs from each of the three colours.
             ' For example, (10,20,30) against a border of (10,99,99) shares R and is left alone.
@@ -518,6 +511,7 @@ Public Module Bitmaps
         ' Draws bSrc at the origin at its own size; bDest is changed in place and returned.
         g.DrawImage(bSrc, rSrc, 0, 0, bSrc.Width, bSrc.Height, usSrc, imageAttr)
         g.Dispose()
+        imageAttr.Dispose()
 
         Return bDest
     End Function

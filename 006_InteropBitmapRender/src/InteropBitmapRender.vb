@@ -806,7 +806,8 @@ Partial Public Class InteropBitmapRender
         Dim FontTest As New Font(m_fontName, FontSize, effectiveFontStyle, GraphicsUnit.Pixel)
         Dim bmGraphics As Graphics
         Dim fontItalic As Font
-        Dim fontNormal As New Font(m_fontName, FontSize, effectiveFontStyle, GraphicsUnit.Pixel)
+        ' The same font as FontTest, which the loops below reassign; fontNormal.Dispose() releases it.
+        Dim fontNormal As Font = FontTest
         fontItalic = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
         Dim fontBoldOnly As New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
         Dim fontUnderline As New Font(m_fontName, FontSize, FontStyle.Underline, GraphicsUnit.Pixel)
@@ -1012,6 +1013,8 @@ Partial Public Class InteropBitmapRender
 
                         bmGraphics.DrawPath(pnShadow, path)
                     End If
+                    pnShadow.Dispose()
+                    path.Dispose()
                     ' Calculate the length of the character just drawn and add to the length of preceeding characters to calculate next character position
                     Dim szeCharacter As SizeF = MeasureString(fontText, bmGraphics, FontTest)
                     singOffsetLeft = szeCharacter.Width
@@ -1170,6 +1173,7 @@ Partial Public Class InteropBitmapRender
                 Dim path As New GraphicsPath
                 path.AddString(fontText, FontTest.FontFamily, CInt(effectiveFontStyle), FontSize, New Point(CInt(textLeft + leftCentreAlignment), intTop), sf)
                 bmGraphics.FillPath(textBrush, path)
+                path.Dispose()
 
                 ' Calculate the length of the character just drawn and add to the length of preceeding characters to calculate next character position
                 szeCharacter = MeasureString(fontText, bmGraphics, FontTest)
@@ -1191,6 +1195,8 @@ Partial Public Class InteropBitmapRender
         End If
         fontNormal.Dispose()
         fontItalic.Dispose()
+        fontBoldOnly.Dispose()
+        fontUnderline.Dispose()
         FontTest.Dispose()
         bmGraphics.Dispose()
         textBrush.Dispose()
@@ -1254,7 +1260,8 @@ Partial Public Class InteropBitmapRender
         Dim bmGraphics As Graphics
 
         Dim fontItalic As Font
-        Dim fontNormal As New Font(m_fontName, FontSize, effectiveFontStyle, GraphicsUnit.Pixel)
+        ' The same font as FontTest, which the loops below reassign; fontNormal.Dispose() releases it.
+        Dim fontNormal As Font = FontTest
         fontItalic = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
         Dim fontBoldOnly As New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
         textBrush = New SolidBrush(m_fontColor)
@@ -1454,6 +1461,8 @@ Partial Public Class InteropBitmapRender
 
                         bmGraphics.DrawPath(pnShadow, path)
                     End If
+                    pnShadow.Dispose()
+                    path.Dispose()
                     ' Calculate the length of the character just drawn and add to the length of preceeding characters to calculate next character position
                     Dim szeCharacter As SizeF = MeasureString(fontText, bmGraphics, FontTest)
                     singOffsetLeft = szeCharacter.Width
@@ -1606,6 +1615,7 @@ Partial Public Class InteropBitmapRender
                 bmGraphics.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality
                 bmGraphics.PixelOffsetMode = m_pixelOffsetMode
                 bmGraphics.FillPath(textBrush, path)
+                path.Dispose()
 
                 ' Calculate the length of the character just drawn and add to the length of preceeding characters to calculate next character position
                 szeCharacter = MeasureString(fontText, bmGraphics, FontTest)
@@ -1628,6 +1638,7 @@ Partial Public Class InteropBitmapRender
 
         fontNormal.Dispose()
         fontItalic.Dispose()
+        fontBoldOnly.Dispose()
         FontTest.Dispose()
         bmGraphics.Dispose()
         textBrush.Dispose()
@@ -1813,6 +1824,8 @@ Partial Public Class InteropBitmapRender
                 bmGraphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
                 bmGraphics.PixelOffsetMode = m_pixelOffsetMode
                 bmGraphics.DrawPath(pnShadow, path)
+                pnShadow.Dispose()
+                path.Dispose()
 
             End If
 
@@ -1883,6 +1896,7 @@ Partial Public Class InteropBitmapRender
             bmGraphics.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality
             bmGraphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
             bmGraphics.DrawString(rowsOfText(intRow), FontTest, textBrush, New Point(textLeft, intTop), szeStringFormat)
+            path.Dispose()
 
 
         Next
@@ -1917,7 +1931,9 @@ Partial Public Class InteropBitmapRender
             Dim bmpLocal As Bitmap
             Dim rectClone As Rectangle = New Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height)
             bmpLocal = m_Bitmap.Clone(rectClone, m_Bitmap.PixelFormat)
+            Dim previousImage As Image = pbPreview.Image
             pbPreview.Image = bmpLocal
+            If previousImage IsNot Nothing Then previousImage.Dispose()
         Catch ex As Exception
         End Try
     End Sub

@@ -1,4 +1,6 @@
+Imports System.ComponentModel
 Imports System.IO
+Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Threading
 Imports InteropAudioProcessor
 Imports NAudio.Wave
@@ -149,6 +151,51 @@ Public Class AudioProcessorTests
         Assert.Contains(wav, failedText)
         Assert.False(started)
         Assert.Equal({False, 0, "", ""}, finish)
+    End Sub
+
+    <Fact>
+    Public Sub AnErrorDuringTheRunFailsIt()
+        ' A file without samples has no duration to measure the progress against.
+        Using writer As New WaveFileWriter(wav, New WaveFormat(8000, 16, 2))
+        End Using
+        ctl.StartProcessing(wav, FrameRate, True, 10, 250, 5, 3)
+        PumpUntil(Function() finish IsNot Nothing)
+
+        Assert.NotNull(failedText)
+        Assert.Equal({False, 0, "", ""}, finish)
+    End Sub
+
+    <Fact>
+    Public Sub AProcessorDisposesTwiceWithoutError()
+        Dim errDescription As String = "", userDescription As String = ""
+        Dim audio As New clsAudioProcessor(wav, True, FrameRate, New BackgroundWorker(), Nothing, False, errDescription, userDescription)
+        audio.Dispose()
+        audio.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ASilentEnvelopeHasNoSpeech()
+        Assert.Empty(New ActivityDetector(10, 250, 5, 3).process(New Integer(69) {}))
+    End Sub
+
+    <Fact>
+    Public Sub ALongZoneRunningToTheEndIsKept()
+        Dim envelope As Integer() = New Integer(4) {}.Concat(Enumerable.Repeat(60, 50)).ToArray()
+        Assert.Equal({4, 55}, New ActivityDetector(10, 20, 5, 3).process(envelope))
+    End Sub
+
+    <Fact>
+    Public Sub ARegistrationErrorCrossesADomainBoundary()
+        ' Between application domains an exception travels serialized, as the binary formatter does it.
+        Dim registrationError As Type = GetType(InteropAudioLevel).Assembly.GetType("Microsoft.InteropFormTools.ComRegistrationException")
+        Dim formatter As New BinaryFormatter()
+        Using stream As New MemoryStream()
+            formatter.Serialize(stream, Activator.CreateInstance(registrationError, "Could not register.", New IOException()))
+            stream.Position = 0
+            Dim caught As Exception = CType(formatter.Deserialize(stream), Exception)
+            Assert.IsType(registrationError, caught)
+            Assert.IsType(Of IOException)(caught.InnerException)
+        End Using
     End Sub
 
 End Class

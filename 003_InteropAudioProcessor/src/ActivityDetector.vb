@@ -92,7 +92,8 @@ Public Class ActivityDetector
     End Function
 
     ''' <summary>
-    ''' Averages only positive samples, and the Double quotient is rounded back to Integer.
+    ''' Averages only positive samples, and the Double quotient is rounded back to Integer. With
+    ''' no positive sample, as in silence, the mean is 0.
     ''' </summary>
     Private Function GetOverallMeanValue() As Integer
         Dim sumFragments As Integer = 0
@@ -106,6 +107,9 @@ Public Class ActivityDetector
 
         Next
 
+        If (countValidFragments = 0) Then
+            Return 0
+        End If
         Return sumFragments / countValidFragments
 
     End Function
@@ -181,7 +185,7 @@ Public Class ActivityDetector
         ' Merges into the previous zone when the gap is under minInterval and the combined span
         ' stays under maxDuration.
         If (lastZoneEnd > 0 AndAlso startPos - activeZones(lastZoneEnd) < minInterval AndAlso endPos - activeZones(lastZoneEnd - 1) < maxDuration) Then
-            activeZones(lastZoneEnd) = endPos - minInterval
+            activeZones(lastZoneEnd) = endPos
             Return
         End If
 
@@ -202,7 +206,7 @@ Public Class ActivityDetector
         ' Splits a long zone where the envelope first rises through the 15th percentile, leaving a
         ' three-sample gap. No mean is recorded for a split zone.
         If (endPos - startPos > maxDuration) Then
-            For i As Integer = startPos To endPos Step 1
+            For i As Integer = startPos To Math.Min(endPos, signalEnvelope.Length - 2) Step 1
                 If (signalEnvelope(i) < percentileThresholdLevel AndAlso signalEnvelope(i + 1) > percentileThresholdLevel) Then
                     activeZones.Add(startPos)
                     activeZones.Add(i)
@@ -229,7 +233,7 @@ Public Class ActivityDetector
 
     ''' <summary>
     ''' Sorts the caller's array in place and interpolates between 1-based ranks. With 5 points at
-    ''' 0.15, index = 4*0.15+1 = 1.6, giving s(0) + 0.6*(s(1)-s(0)). An empty array throws.
+    ''' 0.15, index = 4*0.15+1 = 1.6, giving s(0) + 0.6*(s(1)-s(0)). An empty array gives 0.
     ''' </summary>
     Public Function Percentile(ByVal sequence As Integer(), ByVal pcntile As Double) As Single
         'it is implied here that all data points provided are real numbers and no duplicates.
@@ -237,6 +241,9 @@ Public Class ActivityDetector
         Dim totalPoints As Integer = sequence.Length
         Dim index As Double = (totalPoints - 1) * pcntile + 1
 
+        If (totalPoints = 0) Then
+            Return 0
+        End If
         If (index = 1.0) Then
             Return sequence(0)
         ElseIf (index = totalPoints) Then

@@ -17,6 +17,13 @@ Public Class ComRegistrationException
     Public Sub New(ByVal message As String, ByVal inner As Exception)
         MyBase.New(message, inner)
     End Sub
+
+    ''' <summary>
+    ''' Rebuilds the exception on the far side of the boundary.
+    ''' </summary>
+    Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
+        MyBase.New(info, context)
+    End Sub
 End Class
 
 

@@ -382,6 +382,7 @@ Public Class InteropAudioLevel
         m_frameRate = frameRate
         m_audioOnly = audioOnly
         m_findSpeech = findSpeech
+        m_speechDataFileName = Nothing
         m_minDuration = minDuration
         m_maxDuration = maxDuration
         m_minInterval = minInterval
@@ -428,7 +429,10 @@ Public Class InteropAudioLevel
             Exit Sub
 
 
-        Catch
+        Catch ex As Exception
+            ' An error during the run fails it, as a file that cannot be read does.
+            e.Cancel = True
+            RaiseEvent FailedAsyncEvent(ex.Message)
             Exit Sub
         End Try
     End Sub
@@ -455,8 +459,7 @@ Public Class InteropAudioLevel
                 End If
             End If
             ' SaveData's result doubles as the success flag: an empty name reports False.
-            ' m_speechDataFileName is not reset per run, so without a speech search it holds an
-            ' earlier run's name or Nothing.
+            ' m_speechDataFileName is reset by each start, so without a speech search it is Nothing.
             m_dataFileName = audio.SaveData()
             RaiseEvent FinishAsyncEvent((m_dataFileName.Length > 0), audio.audioFrame.Length, m_dataFileName, m_speechDataFileName)
 
@@ -476,7 +479,7 @@ Public Class InteropAudioLevel
 
         m_speechDataFileName = My.Computer.FileSystem.GetTempFileName
         ' Each Integer goes out as 4 little-endian bytes with no header, so 250 values give a
-        ' 1000-byte file. A write error is swallowed and leaves a short file.
+        ' 1000-byte file. A write error leaves a short file, so its name is not reported.
         Using writer As New FileStream(m_speechDataFileName, FileMode.Create)
             Using myBinaryWriter As New BinaryWriter(writer)
                 Try
@@ -484,6 +487,7 @@ Public Class InteropAudioLevel
                         myBinaryWriter.Write(activityArray(i))
                     Next
                 Catch ex As Exception
+                    m_speechDataFileName = Nothing
                 End Try
             End Using
         End Using

@@ -165,8 +165,11 @@ Public Class clsAudioProcessor : Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Console.WriteLine("---------------- DISPOSING AUDIO PROCESSOR ----------")
-        ' The graph is stopped before its COM object is released below.
-        Me.StopProcessing()
+        ' The graph is stopped before its COM object is released below; a graph already released
+        ' has nothing to stop.
+        If Not Me.MediaControl Is Nothing Then
+            Me.StopProcessing()
+        End If
         ReleaseAllResources()
         Console.WriteLine("---------------- AUDIO PROCESSOR DISPOSED ----------")
     End Sub
@@ -404,7 +407,8 @@ Public Class clsAudioProcessor : Implements IDisposable
                 binwriter.Write(audioFrame(i).RMSRight)
             Next
         Catch ex As Exception
-
+            ' A file cut short is no data: the empty string reports it as a failed save.
+            temppath = ""
         End Try
 
         binwriter.Close()

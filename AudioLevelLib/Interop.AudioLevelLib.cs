@@ -27,12 +27,12 @@ namespace AudioLevelLib {
         private global::System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
         private global::System.Runtime.InteropServices.ComTypes.IConnectionPoint m_ConnectionPoint;
         private void Init () {
-            global::System.Runtime.InteropServices.ComTypes.IConnectionPoint pCP = default(global::System.Runtime.InteropServices.ComTypes.IConnectionPoint);
-            global::System.Guid tmp_guid0 = new global::System.Guid(new byte[] {123, 51, 237, 116, 67, 69, 233, 65, 135, 249, 82, 246, 211, 129, 35, 199});
+            global::System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint;
+            global::System.Guid eventsInterfaceId = typeof(global::AudioLevelLib._IAudioEvents).GUID;
             // If this lookup throws, m_ConnectionPoint stays null and the next subscription tries
             // again.
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp_guid0, out pCP);
-            this.m_ConnectionPoint = ((global::System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref eventsInterfaceId, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new global::System.Collections.ArrayList();
         }
         event global::AudioLevelLib._IAudioEvents_OnFrameEventHandler global::AudioLevelLib._IAudioEvents_Event.OnFrame {
@@ -53,7 +53,7 @@ namespace AudioLevelLib {
                 int cookie = 0;
                 // Advise runs before the handler is stored. If it throws, the sink is never
                 // listed, so remove_OnFrame has no cookie to unadvise.
-                this.m_ConnectionPoint.Advise(((object)(sinkHelper)), out cookie);
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
                 sinkHelper.m_dwCookie = cookie;
                 sinkHelper.m_OnFrameDelegate = handler;
                 this.m_aEventSinkHelpers.Add(sinkHelper);

@@ -367,7 +367,7 @@ Public Class InteropAudioLevel
 
     Private Sub BackgroundWorker_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Label1.Text = "Initialising audio..."
+        StatusLabel.Text = "Initialising audio..."
 
     End Sub
 
@@ -441,7 +441,7 @@ Public Class InteropAudioLevel
         If Me.Visible = True Then
             ' The label update is queued, not run inline, and progress is not shown while the
             ' control is hidden.
-            Me.Label1.BeginInvoke(DirectCast(Sub() UpdateDisplay(e.ProgressPercentage), MethodInvoker))
+            Me.StatusLabel.BeginInvoke(DirectCast(Sub() UpdateDisplay(e.ProgressPercentage), MethodInvoker))
         End If
     End Sub
 
@@ -464,7 +464,7 @@ Public Class InteropAudioLevel
             RaiseEvent FinishAsyncEvent((m_dataFileName.Length > 0), audio.audioFrame.Length, m_dataFileName, m_speechDataFileName)
 
         End If
-        Label1.Text = ""
+        StatusLabel.Text = ""
         audio.Dispose()
         BackgroundWorker1.Dispose()
 
@@ -520,9 +520,9 @@ Public Class InteropAudioLevel
         End If
 
         If m_isEnhancedSpeech = False Then
-            Label1.Text = "Processing audio " + CStr(progress) + "% (Esc to cancel)"
+            StatusLabel.Text = "Processing audio " + CStr(progress) + "% (Esc to cancel)"
         Else
-            Label1.Text = "Getting frequency levels " + CStr(progress) + "%"
+            StatusLabel.Text = "Getting frequency levels " + CStr(progress) + "%"
         End If
 
     End Sub

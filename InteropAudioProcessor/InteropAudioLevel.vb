@@ -365,7 +365,7 @@ Public Class InteropAudioLevel
     Private m_minInterval As Integer
     Private m_InvalidThreshold As Integer
 
-    Private Sub BackgroundWorker_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub InteropAudioLevel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         StatusLabel.Text = "Initialising audio..."
 

@@ -480,8 +480,8 @@ Public Class InteropAudioLevel
         m_speechDataFileName = My.Computer.FileSystem.GetTempFileName
         ' Each Integer goes out as 4 little-endian bytes with no header, so 250 values give a
         ' 1000-byte file. A write error leaves a short file, so its name is not reported.
-        Using writer As New FileStream(m_speechDataFileName, FileMode.Create)
-            Using myBinaryWriter As New BinaryWriter(writer)
+        Using speechFile As New FileStream(m_speechDataFileName, FileMode.Create)
+            Using myBinaryWriter As New BinaryWriter(speechFile)
                 Try
                     For i As Integer = 0 To activityArray.Length - 1
                         myBinaryWriter.Write(activityArray(i))

@@ -120,16 +120,16 @@ Public Class ActivityDetector
     ''' </summary>
     Private Function GetMean(sPos As Integer, ePos As Integer) As Integer
         Dim sumFragments As Integer = 0
-        Dim countNotNulFragments As Integer = 0
+        Dim countFragments As Integer = 0
 
         For i As Integer = sPos To ePos Step 1
             If (i < signalEnvelope.Length) Then
                 sumFragments += signalEnvelope(i)
-                countNotNulFragments += 1
+                countFragments += 1
             End If
         Next
 
-        Return sumFragments / countNotNulFragments
+        Return sumFragments / countFragments
 
     End Function
 

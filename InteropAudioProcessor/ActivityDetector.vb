@@ -251,7 +251,7 @@ Public Class ActivityDetector
         Else
             Dim iPart As Integer = CInt(Int(index))
             Dim fPart As Double = index - iPart
-            Dim res As Double = sequence(iPart - 1) + fPart * (sequence(CInt(iPart)) - sequence(CInt(iPart) - 1))
+            Dim res As Double = sequence(iPart - 1) + fPart * (sequence(iPart) - sequence(iPart - 1))
             Console.WriteLine(res)
             Return CSng(sequence(iPart - 1) + fPart * (sequence(iPart) - sequence(iPart - 1)))
         End If

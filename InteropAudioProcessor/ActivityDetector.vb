@@ -120,16 +120,16 @@ Public Class ActivityDetector
     ''' </summary>
     Private Function GetMean(sPos As Integer, ePos As Integer) As Integer
         Dim sumFragments As Integer = 0
-        Dim countNotNulFragments As Integer = 0
+        Dim countFragments As Integer = 0
 
         For i As Integer = sPos To ePos Step 1
             If (i < signalEnvelope.Length) Then
                 sumFragments += signalEnvelope(i)
-                countNotNulFragments += 1
+                countFragments += 1
             End If
         Next
 
-        Return sumFragments / countNotNulFragments
+        Return sumFragments / countFragments
 
     End Function
 
@@ -251,7 +251,7 @@ Public Class ActivityDetector
         Else
             Dim iPart As Integer = CInt(Int(index))
             Dim fPart As Double = index - iPart
-            Dim res As Double = sequence(iPart - 1) + fPart * (sequence(CInt(iPart)) - sequence(CInt(iPart) - 1))
+            Dim res As Double = sequence(iPart - 1) + fPart * (sequence(iPart) - sequence(iPart - 1))
             Console.WriteLine(res)
             Return CSng(sequence(iPart - 1) + fPart * (sequence(iPart) - sequence(iPart - 1)))
         End If

@@ -156,14 +156,14 @@ Partial Public Class InteropRichTextBox
     Protected Overrides Sub WndProc(ByRef m As Message)
         'When the control is clicked with the left or right mouse button and does not
         'have the focus yet, raise the Enter event.
-        Const WM_enter As Integer = 7
+        Const WM_SETFOCUS As Integer = 7
         Const WM_PARENTNOTIFY As Integer = &H210
         Const WM_LBUTTONDOWN As Integer = &H201
         Const WM_RBUTTONDOWN As Integer = &H204
         Const WM_DESTROY As Integer = 2
 
         Select Case m.Msg
-            Case WM_enter
+            Case WM_SETFOCUS
                 OnEnter(New EventArgs())
             Case WM_PARENTNOTIFY
                 ' A mouse press on a child raises Enter only when focus is not already inside this

@@ -243,7 +243,7 @@ Partial Public Class InteropRichTextBox
     End Sub
 
 
-    Private altkeyPressed As Boolean
+    Private deadKeyPending As Boolean
     Private Sub RichTextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RichTextBox1.KeyDown
 
 
@@ -330,15 +330,15 @@ Partial Public Class InteropRichTextBox
                 e.Handled = True
                 ' The flag marks that a dead key is pending. The next key without Shift clears it
                 ' and is left to the RichTextBox, so the layout can compose the character itself.
-                altkeyPressed = True
+                deadKeyPending = True
             Else
-                If altkeyPressed = True Then
+                If deadKeyPending = True Then
                     If e.Shift = True Then
-                        altkeyPressed = True
+                        deadKeyPending = True
                         e.Handled = True
 
                     Else
-                        altkeyPressed = False
+                        deadKeyPending = False
                     End If
                 Else
                     If e.Control = False Then

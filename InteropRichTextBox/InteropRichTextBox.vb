@@ -351,13 +351,13 @@ Partial Public Class InteropRichTextBox
 
                             Case Else
 
-                                Dim stringut As String
+                                Dim typedText As String
 
-                                stringut = KeyCodeToUnicode(e.KeyCode)
+                                typedText = KeyCodeToUnicode(e.KeyCode)
 
                                 ' An empty result and the characters ".", "?" and the double quote
                                 ' are not inserted here. The RichTextBox types them itself.
-                                Select Case stringut
+                                Select Case typedText
                                     Case ""
 
                                     Case "."
@@ -370,7 +370,7 @@ Partial Public Class InteropRichTextBox
 
                                     Case Else
 
-                                        Me.RichTextBox1.SelectedText = stringut
+                                        Me.RichTextBox1.SelectedText = typedText
                                         ' The character is inserted directly. Suppressing the key
                                         ' press stops the RichTextBox from inserting a second
                                         ' copy.

@@ -549,8 +549,7 @@ Partial Public Class InteropRichTextBox
             ' The family is taken from the font GDI+ resolved for the name, and size and style
             ' from the selection's base font.
             Using tempFont As New Font(value, SelectionBaseFont.Size, SelectionBaseFont.Style)
-                Dim lsFont As New Font(tempFont.FontFamily, SelectionBaseFont.Size, SelectionBaseFont.Style)
-                Me.RichTextBox1.SelectionFont = lsFont
+                Me.RichTextBox1.SelectionFont = New Font(tempFont.FontFamily, SelectionBaseFont.Size, SelectionBaseFont.Style)
             End Using
         End Set
     End Property

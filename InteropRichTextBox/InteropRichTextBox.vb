@@ -1002,13 +1002,11 @@ Partial Public Class InteropRichTextBox
     End Function
 
     Public Function GetLineCount() As Short
-        Dim ret As Short
         Dim r As IntPtr = SendMessage(Me.RichTextBox1.Handle, _
                EM_GETLINECOUNT, _
                System.IntPtr.Zero, _
                System.IntPtr.Zero)
-        ret = r.ToInt32
-        Return ret
+        Return r.ToInt32
     End Function
 
     Public Function GetLineLength(ByVal LineNumber As Integer) As Short

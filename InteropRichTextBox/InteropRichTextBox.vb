@@ -317,10 +317,8 @@ Partial Public Class InteropRichTextBox
 
         ''''''''''''''''Call function use win32 api
         Dim keyCode As UInt32
-        Dim retCode As UInt32
         keyCode = e.KeyCode
         Dim ret As UInt32 = MapVirtualKey(keyCode, MapType.MAPVK_VK_TO_CHAR)
-        retCode = CUInt(ret And &H80000000)
         ' With the mapping turned off, only the KeyDown event above is raised.
         If (m_enableKeycodeToUnicode <> False) Then
             ' MapVirtualKey with MAPVK_VK_TO_CHAR sets the top bit for a dead key. The
@@ -1089,7 +1087,7 @@ Partial Public Class InteropRichTextBox
         Dim unicode = New StringBuilder()
         ' The return value is ignored, and whatever the call wrote into the buffer is returned. It
         ' is empty when no character was produced.
-        Dim chars = ToUnicodeEx(vkCode, scanCode, keyState, unicode, 5, 0, inputLocaleId)
+        ToUnicodeEx(vkCode, scanCode, keyState, unicode, 5, 0, inputLocaleId)
 
         Return unicode.ToString()
 

@@ -156,14 +156,14 @@ Partial Public Class InteropRichTextBox
     Protected Overrides Sub WndProc(ByRef m As Message)
         'When the control is clicked with the left or right mouse button and does not
         'have the focus yet, raise the Enter event.
-        Const WM_enter As Integer = 7
+        Const WM_SETFOCUS As Integer = 7
         Const WM_PARENTNOTIFY As Integer = &H210
         Const WM_LBUTTONDOWN As Integer = &H201
         Const WM_RBUTTONDOWN As Integer = &H204
         Const WM_DESTROY As Integer = 2
 
         Select Case m.Msg
-            Case WM_enter
+            Case WM_SETFOCUS
                 OnEnter(New EventArgs())
             Case WM_PARENTNOTIFY
                 ' A mouse press on a child raises Enter only when focus is not already inside this
@@ -243,7 +243,7 @@ Partial Public Class InteropRichTextBox
     End Sub
 
 
-    Private altkeyPressed As Boolean
+    Private deadKeyPending As Boolean
     Private Sub RichTextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RichTextBox1.KeyDown
 
 
@@ -317,10 +317,8 @@ Partial Public Class InteropRichTextBox
 
         ''''''''''''''''Call function use win32 api
         Dim keyCode As UInt32
-        Dim retCode As UInt32
         keyCode = e.KeyCode
         Dim ret As UInt32 = MapVirtualKey(keyCode, MapType.MAPVK_VK_TO_CHAR)
-        retCode = CUInt(ret And &H80000000)
         ' With the mapping turned off, only the KeyDown event above is raised.
         If (m_enableKeycodeToUnicode <> False) Then
             ' MapVirtualKey with MAPVK_VK_TO_CHAR sets the top bit for a dead key. The
@@ -330,15 +328,15 @@ Partial Public Class InteropRichTextBox
                 e.Handled = True
                 ' The flag marks that a dead key is pending. The next key without Shift clears it
                 ' and is left to the RichTextBox, so the layout can compose the character itself.
-                altkeyPressed = True
+                deadKeyPending = True
             Else
-                If altkeyPressed = True Then
+                If deadKeyPending = True Then
                     If e.Shift = True Then
-                        altkeyPressed = True
+                        deadKeyPending = True
                         e.Handled = True
 
                     Else
-                        altkeyPressed = False
+                        deadKeyPending = False
                     End If
                 Else
                     If e.Control = False Then
@@ -351,13 +349,13 @@ Partial Public Class InteropRichTextBox
 
                             Case Else
 
-                                Dim stringut As String
+                                Dim typedText As String
 
-                                stringut = KeyCodeToUnicode(e.KeyCode)
+                                typedText = KeyCodeToUnicode(e.KeyCode)
 
                                 ' An empty result and the characters ".", "?" and the double quote
                                 ' are not inserted here. The RichTextBox types them itself.
-                                Select Case stringut
+                                Select Case typedText
                                     Case ""
 
                                     Case "."
@@ -370,7 +368,7 @@ Partial Public Class InteropRichTextBox
 
                                     Case Else
 
-                                        Me.RichTextBox1.SelectedText = stringut
+                                        Me.RichTextBox1.SelectedText = typedText
                                         ' The character is inserted directly. Suppressing the key
                                         ' press stops the RichTextBox from inserting a second
                                         ' copy.
@@ -549,8 +547,7 @@ Partial Public Class InteropRichTextBox
             ' The family is taken from the font GDI+ resolved for the name, and size and style
             ' from the selection's base font.
             Using tempFont As New Font(value, SelectionBaseFont.Size, SelectionBaseFont.Style)
-                Dim lsFont As New Font(tempFont.FontFamily, SelectionBaseFont.Size, SelectionBaseFont.Style)
-                Me.RichTextBox1.SelectionFont = lsFont
+                Me.RichTextBox1.SelectionFont = New Font(tempFont.FontFamily, SelectionBaseFont.Size, SelectionBaseFont.Style)
             End Using
         End Set
     End Property
@@ -1003,13 +1000,11 @@ Partial Public Class InteropRichTextBox
     End Function
 
     Public Function GetLineCount() As Short
-        Dim ret As Short
         Dim r As IntPtr = SendMessage(Me.RichTextBox1.Handle, _
                EM_GETLINECOUNT, _
                System.IntPtr.Zero, _
                System.IntPtr.Zero)
-        ret = r.ToInt32
-        Return ret
+        Return r.ToInt32
     End Function
 
     Public Function GetLineLength(ByVal LineNumber As Integer) As Short
@@ -1092,7 +1087,7 @@ Partial Public Class InteropRichTextBox
         Dim unicode = New StringBuilder()
         ' The return value is ignored, and whatever the call wrote into the buffer is returned. It
         ' is empty when no character was produced.
-        Dim chars = ToUnicodeEx(vkCode, scanCode, keyState, unicode, 5, 0, inputLocaleId)
+        ToUnicodeEx(vkCode, scanCode, keyState, unicode, 5, 0, inputLocaleId)
 
         Return unicode.ToString()
 

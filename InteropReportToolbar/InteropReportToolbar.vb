@@ -194,18 +194,18 @@ Public Class InteropReportToolbar
         ' only raises it when focus is outside the whole control, so it is not raised twice.
         ' WM_DESTROY (&H2) disposes once; the IsDisposed and Disposing checks stop a second
         ' Dispose. MyBase.WndProc still runs for every message, including after that Dispose.
-        If m.Msg = &H7 Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             'WM_SETFOCUS
             Me.OnEnter(New EventArgs)
 
-        ElseIf (m.Msg = &H210) AndAlso _
-            ((m.WParam.ToInt32() = &H201) OrElse _
-             (m.WParam.ToInt32() = &H204)) Then
+        ElseIf (m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY) AndAlso _
+            ((m.WParam.ToInt32() = ActiveXControlHelpers.WM_LBUTTONDOWN) OrElse _
+             (m.WParam.ToInt32() = ActiveXControlHelpers.WM_RBUTTONDOWN)) Then
             'WM_PARENTNOTIFY for a left or right mouse button press on a child control
             If Not (Me.ContainsFocus) Then
                 Me.OnEnter(New EventArgs)
             End If
-        ElseIf (m.Msg = &H2) AndAlso Not IsDisposed AndAlso Not Disposing Then
+        ElseIf (m.Msg = ActiveXControlHelpers.WM_DESTROY) AndAlso Not IsDisposed AndAlso Not Disposing Then
             'WM_DESTROY
             Dispose()
             GC.Collect()

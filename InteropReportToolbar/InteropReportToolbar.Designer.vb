@@ -20,8 +20,8 @@ Partial Class InteropReportToolbar
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(InteropReportToolbar))
-        Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.Panel2 = New System.Windows.Forms.Panel()
+        Me.panelBorder = New System.Windows.Forms.Panel()
+        Me.panelBody = New System.Windows.Forms.Panel()
         Me.ToolStripMain = New System.Windows.Forms.ToolStrip()
         Me.btnClose = New System.Windows.Forms.ToolStripButton()
         Me.Separator = New System.Windows.Forms.ToolStripSeparator()
@@ -36,31 +36,31 @@ Partial Class InteropReportToolbar
         Me.btnStats = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
         Me.btnReferences = New System.Windows.Forms.ToolStripButton()
-        Me.Panel1.SuspendLayout()
+        Me.panelBorder.SuspendLayout()
         Me.ToolStripMain.SuspendLayout()
         Me.SuspendLayout()
         '
-        'Panel1
+        'panelBorder
         '
-        Me.Panel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(196, Byte), Integer), CType(CType(196, Byte), Integer), CType(CType(205, Byte), Integer))
-        Me.Panel1.Controls.Add(Me.Panel2)
-        Me.Panel1.Controls.Add(Me.ToolStripMain)
-        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Panel1.Location = New System.Drawing.Point(0, 0)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Padding = New System.Windows.Forms.Padding(1)
-        Me.Panel1.Size = New System.Drawing.Size(544, 468)
-        Me.Panel1.TabIndex = 5
+        Me.panelBorder.BackColor = System.Drawing.Color.FromArgb(CType(CType(196, Byte), Integer), CType(CType(196, Byte), Integer), CType(CType(205, Byte), Integer))
+        Me.panelBorder.Controls.Add(Me.panelBody)
+        Me.panelBorder.Controls.Add(Me.ToolStripMain)
+        Me.panelBorder.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.panelBorder.Location = New System.Drawing.Point(0, 0)
+        Me.panelBorder.Name = "panelBorder"
+        Me.panelBorder.Padding = New System.Windows.Forms.Padding(1)
+        Me.panelBorder.Size = New System.Drawing.Size(544, 468)
+        Me.panelBorder.TabIndex = 5
         '
-        'Panel2
+        'panelBody
         '
-        Me.Panel2.BackColor = System.Drawing.Color.White
-        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Panel2.Location = New System.Drawing.Point(1, 28)
-        Me.Panel2.Name = "Panel2"
-        Me.Panel2.Padding = New System.Windows.Forms.Padding(3, 6, 3, 3)
-        Me.Panel2.Size = New System.Drawing.Size(542, 439)
-        Me.Panel2.TabIndex = 1
+        Me.panelBody.BackColor = System.Drawing.Color.White
+        Me.panelBody.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.panelBody.Location = New System.Drawing.Point(1, 28)
+        Me.panelBody.Name = "panelBody"
+        Me.panelBody.Padding = New System.Windows.Forms.Padding(3, 6, 3, 3)
+        Me.panelBody.Size = New System.Drawing.Size(542, 439)
+        Me.panelBody.TabIndex = 1
         '
         'ToolStripMain
         '
@@ -220,19 +220,19 @@ Partial Class InteropReportToolbar
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Transparent
-        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.panelBorder)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Name = "InteropReportToolbar"
         Me.Size = New System.Drawing.Size(544, 468)
-        Me.Panel1.ResumeLayout(False)
-        Me.Panel1.PerformLayout()
+        Me.panelBorder.ResumeLayout(False)
+        Me.panelBorder.PerformLayout()
         Me.ToolStripMain.ResumeLayout(False)
         Me.ToolStripMain.PerformLayout()
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents panelBorder As System.Windows.Forms.Panel
+    Friend WithEvents panelBody As System.Windows.Forms.Panel
     Friend WithEvents ToolStripMain As System.Windows.Forms.ToolStrip
     Friend WithEvents btnClose As System.Windows.Forms.ToolStripButton
     Friend WithEvents Separator As System.Windows.Forms.ToolStripSeparator

@@ -45,7 +45,7 @@ Public Class InteropReportToolbar
     Public Event Click()
 
     ''' <summary>
-    ''' This handles clicks on the control's own surface only. Panel1 fills the control, and
+    ''' This handles clicks on the control's own surface only. panelBorder fills the control, and
     ''' clicks on child controls do not raise it.
     ''' </summary>
     Private Sub InteropUserControl_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click

@@ -722,10 +722,10 @@ Partial Public Class InteropBitmapRender
     End Sub
     Public Sub SaveTheBitmap(ByVal param As Object)
         Dim bitmapName As String
-        Dim m_Bitmap As Bitmap = param(0)
+        Dim bitmapToSave As Bitmap = param(0)
         bitmapName = CType(param(1), String)
-        m_Bitmap.Save(bitmapName, m_imageFormat)
-        m_Bitmap.Dispose()
+        bitmapToSave.Save(bitmapName, m_imageFormat)
+        bitmapToSave.Dispose()
     End Sub
     Public Sub SaveBlankBitmapAs(ByVal bitmapName As String)
         If m_BlankBitmap Is Nothing Then
@@ -768,10 +768,10 @@ Partial Public Class InteropBitmapRender
     End Sub
     Public Sub SaveBlankBitmap(ByVal param As Object)
         Dim bitmapName As String
-        Dim m_Bitmap As Bitmap = param(0)
+        Dim bitmapToSave As Bitmap = param(0)
         bitmapName = CType(param(1), String)
-        m_Bitmap.Save(bitmapName, m_imageFormat)
-        m_Bitmap.Dispose()
+        bitmapToSave.Save(bitmapName, m_imageFormat)
+        bitmapToSave.Dispose()
     End Sub
     Public Sub DrawBitmap(Optional ByRef xPos As Integer = 0, Optional ByRef yPos As Integer = 0, Optional ByRef outputWidth As Integer = 0, Optional ByRef outputHeight As Integer = 0, Optional ByVal IsItalic As Boolean = False, Optional ByVal rowNumber As Integer = 0, Optional ByVal ColorString As String = "00000000000")
         Dim bmpHeight, bmpWidth As Integer

@@ -937,7 +937,7 @@ Partial Public Class InteropBitmapRender
             rctBounds(intRow) = rectTextBox
             Dim boolItalicsOn As Boolean = False
             Dim boolBoldOn As Boolean = False
-            Dim fontItalicized As Boolean = False
+            Dim boolUnderlineOn As Boolean = False
             Dim fontText As String = ""
             Dim leftCentreAlignment As Single = 0
             If m_borderSize > 0 Then
@@ -996,7 +996,7 @@ Partial Public Class InteropBitmapRender
                     If IsItalic Then
                         effectiveFontStyle = effectiveFontStyle Or FontStyle.Italic
                     End If
-                    If fontItalicized Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Underline
+                    If boolUnderlineOn Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Underline
                     If boolBoldOn Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Bold
                     Dim sf As StringFormat = StringFormat.GenericTypographic
                     sf.FormatFlags = StringFormatFlags.FitBlackBox
@@ -1079,7 +1079,7 @@ Partial Public Class InteropBitmapRender
             textLeft = textLeft + m_xOffset3D
             Dim boolItalicsOn As Boolean = False
             Dim boolBoldOn As Boolean = False
-            Dim fontItalicized As Boolean = False
+            Dim boolUnderlineOn As Boolean = False
             Dim fontText As String = ""
             Dim leftCentreAlignment As Single = 0
             Dim szeCharacter As SizeF
@@ -1165,7 +1165,7 @@ Partial Public Class InteropBitmapRender
                     effectiveFontStyle = FontStyle.Regular
                 End If
                 If IsItalic Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Italic
-                If fontItalicized Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Underline
+                If boolUnderlineOn Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Underline
                 If boolBoldOn Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Bold
                 Dim sf As StringFormat = StringFormat.GenericTypographic
                 sf.FormatFlags = StringFormatFlags.FitBlackBox
@@ -1809,7 +1809,7 @@ Partial Public Class InteropBitmapRender
                 End If
             End If
             rctBounds(intRow) = rectTextBox
-            Dim fontItalicized As Boolean = False
+            Dim boolUnderlineOn As Boolean = False
             Dim fontText As String = ""
             Dim leftCentreAlignment As Single = 0
             If m_borderSize > 0 Then
@@ -1880,7 +1880,7 @@ Partial Public Class InteropBitmapRender
 
             ' Do a 3D effect shift of a + or - 1
             textLeft = textLeft + m_xOffset3D
-            Dim fontItalicized As Boolean = False
+            Dim boolUnderlineOn As Boolean = False
             Dim characterString As String = ""
             Dim characterWidth As Single = 0
             textBrush.Color = m_fontColor

@@ -1976,9 +1976,9 @@ Partial Public Class InteropBitmapRender
 
     Private Function GetStringSizeF(ByVal chars() As Char, ByVal g As Graphics, ByVal fontBase As Font, ByVal fontItalic As Font, ByVal fontNormal As Font) As SizeF
         Dim ItalicsOn As Boolean = False
-        Dim termString As SizeF
+        Dim totalSize As SizeF
         Dim textString As String = ""
-        If chars.Length = 0 Then Return termString
+        If chars.Length = 0 Then Return totalSize
 
         Dim x As Integer = 0
         For x = 0 To chars.Length - 1
@@ -1993,10 +1993,10 @@ Partial Public Class InteropBitmapRender
             Else
                 textString = CStr(chars(x))
             End If
-            termString.Width = termString.Width + MeasureString(textString, g, fontBase).Width
+            totalSize.Width = totalSize.Width + MeasureString(textString, g, fontBase).Width
         Next
-        termString.Height = MeasureString(chars(0), g, fontBase).Height
-        Return termString
+        totalSize.Height = MeasureString(chars(0), g, fontBase).Height
+        Return totalSize
     End Function
 
     Private Function GetPixelsFromPoints(ByVal points As Single, ByVal dpi As Single) As Single

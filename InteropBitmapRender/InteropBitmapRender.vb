@@ -1948,9 +1948,7 @@ Partial Public Class InteropBitmapRender
         Dim sfStringFormat As StringFormat
         sfStringFormat = StringFormat.GenericTypographic
         sfStringFormat.FormatFlags = StringFormatFlags.FitBlackBox Or StringFormatFlags.MeasureTrailingSpaces Or StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
-        Dim szeString As New SizeF
-        szeString = g.MeasureString(szText, f, Integer.MaxValue, sfStringFormat)
-        MeasureString = szeString
+        Return g.MeasureString(szText, f, Integer.MaxValue, sfStringFormat)
     End Function
     Private Function GetTextBounds(ByVal rects() As Rectangle) As Rectangle
         Dim idx As Integer

@@ -251,7 +251,7 @@ Public Module Bitmaps
         Dim loopTo_Width As Integer = b.Width - 2
         Dim loopTo_Height As Integer = b.Height - 2
         ' Set points to start
-        Dim idx As Integer = CType((yStart * b.Width * 4) + (xStart * 4), Integer)
+        Dim idx As Integer = (yStart * b.Width * 4) + (xStart * 4)
         If xWidth > 0 Then loopTo_Width = xStart + xWidth
         If yHeight > 0 Then loopTo_Height = yStart + yHeight
         ' Bytes from the end of one row's windows to the start of the next row's

@@ -1003,7 +1003,7 @@ Partial Public Class InteropBitmapRender
                     sf.Alignment = StringAlignment.Near
                     Dim path As New GraphicsPath
                     path.AddString(fontText, FontTest.FontFamily, CInt(effectiveFontStyle), FontSize, New Point(CInt(textLeft + leftCentreAlignment), intTop), sf)
-                    Dim pnShadow As New Pen(shadowBrush, CInt(m_borderSize * 2))
+                    Dim pnShadow As New Pen(shadowBrush, m_borderSize * 2)
                     pnShadow.LineJoin = m_borderShape
                     bmGraphics.DrawPath(pnShadow, path)
                     ' Shadows only apply if there is any horizontal or vertical offset
@@ -1446,7 +1446,7 @@ Partial Public Class InteropBitmapRender
                     sf.Alignment = StringAlignment.Near
                     Dim path As New GraphicsPath
                     path.AddString(fontText, FontTest.FontFamily, CInt(effectiveFontStyle), FontSize, New Point(CInt(textLeft + leftCentreAlignment), intTop), sf)
-                    Dim pnShadow As New Pen(shadowBrushBase, CInt(m_borderSize * 2))
+                    Dim pnShadow As New Pen(shadowBrushBase, m_borderSize * 2)
                     pnShadow.LineJoin = m_borderShape
                     bmGraphics.SmoothingMode = m_smoothingMode
                     bmGraphics.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
@@ -1819,7 +1819,7 @@ Partial Public Class InteropBitmapRender
                 sf.FormatFlags = StringFormatFlags.FitBlackBox
                 Dim path As New GraphicsPath
                 path.AddString(rowsOfText(intRow), FontTest.FontFamily, CInt(effectiveFontStyle), FontSize, New Point(textLeft + m_shadowX, intTop + m_shadowY), sf)
-                Dim pnShadow As New Pen(shadowBrushBase, CInt(m_borderSize * 2))
+                Dim pnShadow As New Pen(shadowBrushBase, m_borderSize * 2)
                 pnShadow.LineJoin = m_borderShape
                 bmGraphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
                 bmGraphics.PixelOffsetMode = m_pixelOffsetMode

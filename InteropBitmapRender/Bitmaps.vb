@@ -183,32 +183,32 @@ Public Module Bitmaps
     Public Function Make24BitRGB(b As Bitmap) As Bitmap
         ' This will make up for the undocumented (GDI+) feature of '4' byte boundaries,
         ' where data may be skipped (r,g,b) if the width of the image is not divisible by four
-        Dim saveJpeg2 As New Bitmap(b.Width, b.Height, PixelFormat.Format24bppRgb)
-        Dim g As Graphics = Graphics.FromImage(saveJpeg2)
+        Dim converted As New Bitmap(b.Width, b.Height, PixelFormat.Format24bppRgb)
+        Dim g As Graphics = Graphics.FromImage(converted)
 
         ' This replaces the current index and allows the entire image to be displayed
         ' after setting the new (empty) view pixel format:
-        ' ie. g.DrawImageUnscaled(saveJpeg2, 0, 0)
+        ' ie. g.DrawImageUnscaled(converted, 0, 0)
         g.DrawImage(b, 0, 0, b.Width, b.Height)
 
         g.Dispose()
 
-        Return saveJpeg2
+        Return converted
     End Function
     Public Function Make32BitARGB(b As Bitmap) As Bitmap
         ' This will make up for the undocumented (GDI+) feature of '4' byte boundaries,
         ' where data may be skipped (r,g,b) if the width of the image is not divisible by four
-        Dim saveJpeg2 As New Bitmap(b.Width, b.Height, PixelFormat.Format32bppArgb)
-        Dim g As Graphics = Graphics.FromImage(saveJpeg2)
+        Dim converted As New Bitmap(b.Width, b.Height, PixelFormat.Format32bppArgb)
+        Dim g As Graphics = Graphics.FromImage(converted)
 
         ' This replaces the current index and allows the entire image to be displayed
         ' after setting the new (empty) view pixel format:
-        ' ie. g.DrawImageUnscaled(saveJpeg2, 0, 0)
+        ' ie. g.DrawImageUnscaled(converted, 0, 0)
         g.DrawImage(b, 0, 0, b.Width, b.Height)
 
         g.Dispose()
 
-        Return saveJpeg2
+        Return converted
     End Function
     Public Function Make8BitPNG(b As Bitmap) As Bitmap
         ' This will make up for the undocumented (GDI+) feature of '4' byte boundaries,

@@ -517,8 +517,6 @@ Public Module Bitmaps
     End Function
 
     Public Function CropBitmap(ByRef bmp As Bitmap, cropX As Integer, cropY As Integer, cropWidth As Integer, cropHeight As Integer) As Bitmap
-        'init resulting bitmap
-        Dim result As Bitmap
         'init rect to crop
         If cropX < 0 Then cropX = 0
         ' The width is capped at Width - 1, so the crop is at least one pixel narrower than the
@@ -532,8 +530,7 @@ Public Module Bitmaps
         If cropX + cropWidth > (bmp.Width - 1) Then cropX = bmp.Width - (cropWidth + 1)
         Dim cropRect As New Rectangle(cropX, cropY, cropWidth, cropHeight)
         'fill rect
-        result = bmp.Clone(cropRect, bmp.PixelFormat)
-        Return result
+        Return bmp.Clone(cropRect, bmp.PixelFormat)
     End Function
 
     Public Function ZoomBitmap(srcBitmap As Bitmap, newWidth As Integer, newHeight As Integer, destRect As Rectangle) As Bitmap

@@ -793,8 +793,8 @@ Partial Public Class InteropBitmapRender
         Dim effectiveFontStyle As FontStyle
         Dim textBrush, shadowBrush As SolidBrush
         Dim blackTransparentBrush As SolidBrush
-        Dim singLeading, singFontAscent As Single
-        Dim singDescent, singLineSpacing, singAdjustY As Single
+        Dim singCellAscent, singCellDescent As Single
+        Dim singEmHeight, singLineSpacing, singAdjustY As Single
         Dim singTextOffsetY As Single
         Dim boxTop As Single
 
@@ -820,11 +820,11 @@ Partial Public Class InteropBitmapRender
         End If
         m_Bitmap = New Bitmap(bmpWidth, bmpHeight, PixelFormat.Format32bppArgb)
         bmGraphics = Graphics.FromImage(m_Bitmap)
-        singDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singLeading = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singEmHeight = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singCellAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
         singLineSpacing = GetPixelsFromDesignUnits(FontTest.FontFamily.GetLineSpacing(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singFontAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singAdjustY = singLineSpacing - (singLeading + singFontAscent)
+        singCellDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singAdjustY = singLineSpacing - (singCellAscent + singCellDescent)
 
         Dim transparent As Color = Color.FromArgb(0, 255, 255, 255)
         bmGraphics.Clear(transparent)
@@ -874,15 +874,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -916,13 +916,13 @@ Partial Public Class InteropBitmapRender
                 rectTextBox.X = textLeft - m_boxPadLeft - m_borderSize
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = CInt(stringSize.Width) + m_boxPadLeft + m_boxPadRight + m_borderSize * 2
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             ElseIf m_boxType > 131 Then
                 ' Draw a box across the bottom that spans the screen
                 rectTextBox.X = 0
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = bmpWidth
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             End If
             If m_xOffset3D <> 0 Then
                 rectTextBox.X = 0
@@ -1052,15 +1052,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - (m_rowSpacing * (rowsOfText.Length - 1 - intRow))
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - (m_rowSpacing * (rowsOfText.Length - 1 - intRow))
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1246,8 +1246,8 @@ Partial Public Class InteropBitmapRender
         Dim effectiveFontStyle As FontStyle
         Dim textBrush, shadowBrushBase As SolidBrush
         Dim blackTransparentBrush As SolidBrush
-        Dim singLeading, singFontAscent As Single
-        Dim singDescent, singLineSpacing, singAdjustY As Single
+        Dim singCellAscent, singCellDescent As Single
+        Dim singEmHeight, singLineSpacing, singAdjustY As Single
         Dim singTextOffsetY As Single
         Dim boxTop As Single
 
@@ -1272,11 +1272,11 @@ Partial Public Class InteropBitmapRender
         End If
         m_Bitmap = New Bitmap(bmpWidth, bmpHeight, PixelFormat.Format32bppArgb)
         bmGraphics = Graphics.FromImage(m_Bitmap)
-        singDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singLeading = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singEmHeight = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singCellAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
         singLineSpacing = GetPixelsFromDesignUnits(FontTest.FontFamily.GetLineSpacing(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singFontAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singAdjustY = singLineSpacing - (singLeading + singFontAscent)
+        singCellDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singAdjustY = singLineSpacing - (singCellAscent + singCellDescent)
 
         Dim transparent As Color = Color.FromArgb(0, 255, 255, 255)
         bmGraphics.Clear(transparent)
@@ -1326,15 +1326,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1368,13 +1368,13 @@ Partial Public Class InteropBitmapRender
                 rectTextBox.X = textLeft - m_boxPadLeft - m_borderSize
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = CInt(stringSize.Width) + m_boxPadLeft + m_boxPadRight + m_borderSize * 2
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             ElseIf m_boxType > 131 Then
                 ' Draw a box across the bottom that spans the screen
                 rectTextBox.X = 0
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = bmpWidth
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             End If
             If m_xOffset3D <> 0 Then
                 rectTextBox.X = 0
@@ -1502,15 +1502,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - (m_rowSpacing * (rowsOfText.Length - 1 - intRow))
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - (m_rowSpacing * (rowsOfText.Length - 1 - intRow))
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1672,8 +1672,8 @@ Partial Public Class InteropBitmapRender
         Dim effectiveFontStyle As FontStyle
         Dim textBrush, shadowBrushBase As SolidBrush
         Dim blackTransparentBrush As SolidBrush
-        Dim singLeading, singFontAscent As Single
-        Dim singDescent, singLineSpacing, singAdjustY As Single
+        Dim singCellAscent, singCellDescent As Single
+        Dim singEmHeight, singLineSpacing, singAdjustY As Single
         Dim singTextOffsetY As Single
         Dim boxTop As Single
 
@@ -1696,11 +1696,11 @@ Partial Public Class InteropBitmapRender
         End If
         m_Bitmap = New Bitmap(bmpWidth, bmpHeight, PixelFormat.Format32bppArgb)
         bmGraphics = Graphics.FromImage(m_Bitmap)
-        singDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singLeading = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singEmHeight = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singCellAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
         singLineSpacing = GetPixelsFromDesignUnits(FontTest.FontFamily.GetLineSpacing(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singFontAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singAdjustY = singLineSpacing - (singLeading + singFontAscent)
+        singCellDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singAdjustY = singLineSpacing - (singCellAscent + singCellDescent)
 
         Dim transparent As Color = Color.FromArgb(0, 255, 255, 255)
         bmGraphics.Clear(transparent)
@@ -1748,15 +1748,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1790,13 +1790,13 @@ Partial Public Class InteropBitmapRender
                 rectTextBox.X = textLeft - m_boxPadLeft - m_borderSize
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = CInt(stringSize.Width) + m_boxPadLeft + m_boxPadRight + m_borderSize * 2
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             ElseIf m_boxType > 131 Then
                 ' Draw a box across the bottom that spans the screen
                 rectTextBox.X = 0
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = bmpWidth
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             End If
             If m_xOffset3D <> 0 Then
                 rectTextBox.X = 0
@@ -1855,15 +1855,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft

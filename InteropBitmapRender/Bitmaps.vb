@@ -183,32 +183,32 @@ Public Module Bitmaps
     Public Function Make24BitRGB(b As Bitmap) As Bitmap
         ' This will make up for the undocumented (GDI+) feature of '4' byte boundaries,
         ' where data may be skipped (r,g,b) if the width of the image is not divisible by four
-        Dim saveJpeg2 As New Bitmap(b.Width, b.Height, PixelFormat.Format24bppRgb)
-        Dim g As Graphics = Graphics.FromImage(saveJpeg2)
+        Dim converted As New Bitmap(b.Width, b.Height, PixelFormat.Format24bppRgb)
+        Dim g As Graphics = Graphics.FromImage(converted)
 
         ' This replaces the current index and allows the entire image to be displayed
         ' after setting the new (empty) view pixel format:
-        ' ie. g.DrawImageUnscaled(saveJpeg2, 0, 0)
+        ' ie. g.DrawImageUnscaled(converted, 0, 0)
         g.DrawImage(b, 0, 0, b.Width, b.Height)
 
         g.Dispose()
 
-        Return saveJpeg2
+        Return converted
     End Function
     Public Function Make32BitARGB(b As Bitmap) As Bitmap
         ' This will make up for the undocumented (GDI+) feature of '4' byte boundaries,
         ' where data may be skipped (r,g,b) if the width of the image is not divisible by four
-        Dim saveJpeg2 As New Bitmap(b.Width, b.Height, PixelFormat.Format32bppArgb)
-        Dim g As Graphics = Graphics.FromImage(saveJpeg2)
+        Dim converted As New Bitmap(b.Width, b.Height, PixelFormat.Format32bppArgb)
+        Dim g As Graphics = Graphics.FromImage(converted)
 
         ' This replaces the current index and allows the entire image to be displayed
         ' after setting the new (empty) view pixel format:
-        ' ie. g.DrawImageUnscaled(saveJpeg2, 0, 0)
+        ' ie. g.DrawImageUnscaled(converted, 0, 0)
         g.DrawImage(b, 0, 0, b.Width, b.Height)
 
         g.Dispose()
 
-        Return saveJpeg2
+        Return converted
     End Function
     Public Function Make8BitPNG(b As Bitmap) As Bitmap
         ' This will make up for the undocumented (GDI+) feature of '4' byte boundaries,
@@ -251,7 +251,7 @@ Public Module Bitmaps
         Dim loopTo_Width As Integer = b.Width - 2
         Dim loopTo_Height As Integer = b.Height - 2
         ' Set points to start
-        Dim idx As Integer = CType((yStart * b.Width * 4) + (xStart * 4), Integer)
+        Dim idx As Integer = (yStart * b.Width * 4) + (xStart * 4)
         If xWidth > 0 Then loopTo_Width = xStart + xWidth
         If yHeight > 0 Then loopTo_Height = yStart + yHeight
         ' Bytes from the end of one row's windows to the start of the next row's
@@ -517,8 +517,6 @@ Public Module Bitmaps
     End Function
 
     Public Function CropBitmap(ByRef bmp As Bitmap, cropX As Integer, cropY As Integer, cropWidth As Integer, cropHeight As Integer) As Bitmap
-        'init resulting bitmap
-        Dim result As Bitmap
         'init rect to crop
         If cropX < 0 Then cropX = 0
         ' The width is capped at Width - 1, so the crop is at least one pixel narrower than the
@@ -532,8 +530,7 @@ Public Module Bitmaps
         If cropX + cropWidth > (bmp.Width - 1) Then cropX = bmp.Width - (cropWidth + 1)
         Dim cropRect As New Rectangle(cropX, cropY, cropWidth, cropHeight)
         'fill rect
-        result = bmp.Clone(cropRect, bmp.PixelFormat)
-        Return result
+        Return bmp.Clone(cropRect, bmp.PixelFormat)
     End Function
 
     Public Function ZoomBitmap(srcBitmap As Bitmap, newWidth As Integer, newHeight As Integer, destRect As Rectangle) As Bitmap

@@ -722,10 +722,10 @@ Partial Public Class InteropBitmapRender
     End Sub
     Public Sub SaveTheBitmap(ByVal param As Object)
         Dim bitmapName As String
-        Dim m_Bitmap As Bitmap = param(0)
+        Dim bitmapToSave As Bitmap = param(0)
         bitmapName = CType(param(1), String)
-        m_Bitmap.Save(bitmapName, m_imageFormat)
-        m_Bitmap.Dispose()
+        bitmapToSave.Save(bitmapName, m_imageFormat)
+        bitmapToSave.Dispose()
     End Sub
     Public Sub SaveBlankBitmapAs(ByVal bitmapName As String)
         If m_BlankBitmap Is Nothing Then
@@ -768,10 +768,10 @@ Partial Public Class InteropBitmapRender
     End Sub
     Public Sub SaveBlankBitmap(ByVal param As Object)
         Dim bitmapName As String
-        Dim m_Bitmap As Bitmap = param(0)
+        Dim bitmapToSave As Bitmap = param(0)
         bitmapName = CType(param(1), String)
-        m_Bitmap.Save(bitmapName, m_imageFormat)
-        m_Bitmap.Dispose()
+        bitmapToSave.Save(bitmapName, m_imageFormat)
+        bitmapToSave.Dispose()
     End Sub
     Public Sub DrawBitmap(Optional ByRef xPos As Integer = 0, Optional ByRef yPos As Integer = 0, Optional ByRef outputWidth As Integer = 0, Optional ByRef outputHeight As Integer = 0, Optional ByVal IsItalic As Boolean = False, Optional ByVal rowNumber As Integer = 0, Optional ByVal ColorString As String = "00000000000")
         Dim bmpHeight, bmpWidth As Integer
@@ -793,8 +793,8 @@ Partial Public Class InteropBitmapRender
         Dim effectiveFontStyle As FontStyle
         Dim textBrush, shadowBrush As SolidBrush
         Dim blackTransparentBrush As SolidBrush
-        Dim singLeading, singFontAscent As Single
-        Dim singDescent, singLineSpacing, singAdjustY As Single
+        Dim singCellAscent, singCellDescent As Single
+        Dim singEmHeight, singLineSpacing, singAdjustY As Single
         Dim singTextOffsetY As Single
         Dim boxTop As Single
 
@@ -820,11 +820,11 @@ Partial Public Class InteropBitmapRender
         End If
         m_Bitmap = New Bitmap(bmpWidth, bmpHeight, PixelFormat.Format32bppArgb)
         bmGraphics = Graphics.FromImage(m_Bitmap)
-        singDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singLeading = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singEmHeight = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singCellAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
         singLineSpacing = GetPixelsFromDesignUnits(FontTest.FontFamily.GetLineSpacing(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singFontAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singAdjustY = singLineSpacing - (singLeading + singFontAscent)
+        singCellDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singAdjustY = singLineSpacing - (singCellAscent + singCellDescent)
 
         Dim transparent As Color = Color.FromArgb(0, 255, 255, 255)
         bmGraphics.Clear(transparent)
@@ -874,15 +874,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -916,13 +916,13 @@ Partial Public Class InteropBitmapRender
                 rectTextBox.X = textLeft - m_boxPadLeft - m_borderSize
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = CInt(stringSize.Width) + m_boxPadLeft + m_boxPadRight + m_borderSize * 2
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             ElseIf m_boxType > 131 Then
                 ' Draw a box across the bottom that spans the screen
                 rectTextBox.X = 0
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = bmpWidth
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             End If
             If m_xOffset3D <> 0 Then
                 rectTextBox.X = 0
@@ -937,7 +937,7 @@ Partial Public Class InteropBitmapRender
             rctBounds(intRow) = rectTextBox
             Dim boolItalicsOn As Boolean = False
             Dim boolBoldOn As Boolean = False
-            Dim fontItalicized As Boolean = False
+            Dim boolUnderlineOn As Boolean = False
             Dim fontText As String = ""
             Dim leftCentreAlignment As Single = 0
             If m_borderSize > 0 Then
@@ -996,14 +996,14 @@ Partial Public Class InteropBitmapRender
                     If IsItalic Then
                         effectiveFontStyle = effectiveFontStyle Or FontStyle.Italic
                     End If
-                    If fontItalicized Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Underline
+                    If boolUnderlineOn Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Underline
                     If boolBoldOn Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Bold
                     Dim sf As StringFormat = StringFormat.GenericTypographic
                     sf.FormatFlags = StringFormatFlags.FitBlackBox
                     sf.Alignment = StringAlignment.Near
                     Dim path As New GraphicsPath
                     path.AddString(fontText, FontTest.FontFamily, CInt(effectiveFontStyle), FontSize, New Point(CInt(textLeft + leftCentreAlignment), intTop), sf)
-                    Dim pnShadow As New Pen(shadowBrush, CInt(m_borderSize * 2))
+                    Dim pnShadow As New Pen(shadowBrush, m_borderSize * 2)
                     pnShadow.LineJoin = m_borderShape
                     bmGraphics.DrawPath(pnShadow, path)
                     ' Shadows only apply if there is any horizontal or vertical offset
@@ -1052,15 +1052,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - (m_rowSpacing * (rowsOfText.Length - 1 - intRow))
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - (m_rowSpacing * (rowsOfText.Length - 1 - intRow))
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1079,7 +1079,7 @@ Partial Public Class InteropBitmapRender
             textLeft = textLeft + m_xOffset3D
             Dim boolItalicsOn As Boolean = False
             Dim boolBoldOn As Boolean = False
-            Dim fontItalicized As Boolean = False
+            Dim boolUnderlineOn As Boolean = False
             Dim fontText As String = ""
             Dim leftCentreAlignment As Single = 0
             Dim szeCharacter As SizeF
@@ -1165,7 +1165,7 @@ Partial Public Class InteropBitmapRender
                     effectiveFontStyle = FontStyle.Regular
                 End If
                 If IsItalic Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Italic
-                If fontItalicized Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Underline
+                If boolUnderlineOn Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Underline
                 If boolBoldOn Then effectiveFontStyle = effectiveFontStyle Or FontStyle.Bold
                 Dim sf As StringFormat = StringFormat.GenericTypographic
                 sf.FormatFlags = StringFormatFlags.FitBlackBox
@@ -1246,8 +1246,8 @@ Partial Public Class InteropBitmapRender
         Dim effectiveFontStyle As FontStyle
         Dim textBrush, shadowBrushBase As SolidBrush
         Dim blackTransparentBrush As SolidBrush
-        Dim singLeading, singFontAscent As Single
-        Dim singDescent, singLineSpacing, singAdjustY As Single
+        Dim singCellAscent, singCellDescent As Single
+        Dim singEmHeight, singLineSpacing, singAdjustY As Single
         Dim singTextOffsetY As Single
         Dim boxTop As Single
 
@@ -1272,11 +1272,11 @@ Partial Public Class InteropBitmapRender
         End If
         m_Bitmap = New Bitmap(bmpWidth, bmpHeight, PixelFormat.Format32bppArgb)
         bmGraphics = Graphics.FromImage(m_Bitmap)
-        singDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singLeading = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singEmHeight = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singCellAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
         singLineSpacing = GetPixelsFromDesignUnits(FontTest.FontFamily.GetLineSpacing(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singFontAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singAdjustY = singLineSpacing - (singLeading + singFontAscent)
+        singCellDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singAdjustY = singLineSpacing - (singCellAscent + singCellDescent)
 
         Dim transparent As Color = Color.FromArgb(0, 255, 255, 255)
         bmGraphics.Clear(transparent)
@@ -1326,15 +1326,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1368,13 +1368,13 @@ Partial Public Class InteropBitmapRender
                 rectTextBox.X = textLeft - m_boxPadLeft - m_borderSize
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = CInt(stringSize.Width) + m_boxPadLeft + m_boxPadRight + m_borderSize * 2
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             ElseIf m_boxType > 131 Then
                 ' Draw a box across the bottom that spans the screen
                 rectTextBox.X = 0
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = bmpWidth
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             End If
             If m_xOffset3D <> 0 Then
                 rectTextBox.X = 0
@@ -1446,7 +1446,7 @@ Partial Public Class InteropBitmapRender
                     sf.Alignment = StringAlignment.Near
                     Dim path As New GraphicsPath
                     path.AddString(fontText, FontTest.FontFamily, CInt(effectiveFontStyle), FontSize, New Point(CInt(textLeft + leftCentreAlignment), intTop), sf)
-                    Dim pnShadow As New Pen(shadowBrushBase, CInt(m_borderSize * 2))
+                    Dim pnShadow As New Pen(shadowBrushBase, m_borderSize * 2)
                     pnShadow.LineJoin = m_borderShape
                     bmGraphics.SmoothingMode = m_smoothingMode
                     bmGraphics.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
@@ -1502,15 +1502,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - (m_rowSpacing * (rowsOfText.Length - 1 - intRow))
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - (m_rowSpacing * (rowsOfText.Length - 1 - intRow))
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1672,8 +1672,8 @@ Partial Public Class InteropBitmapRender
         Dim effectiveFontStyle As FontStyle
         Dim textBrush, shadowBrushBase As SolidBrush
         Dim blackTransparentBrush As SolidBrush
-        Dim singLeading, singFontAscent As Single
-        Dim singDescent, singLineSpacing, singAdjustY As Single
+        Dim singCellAscent, singCellDescent As Single
+        Dim singEmHeight, singLineSpacing, singAdjustY As Single
         Dim singTextOffsetY As Single
         Dim boxTop As Single
 
@@ -1696,11 +1696,11 @@ Partial Public Class InteropBitmapRender
         End If
         m_Bitmap = New Bitmap(bmpWidth, bmpHeight, PixelFormat.Format32bppArgb)
         bmGraphics = Graphics.FromImage(m_Bitmap)
-        singDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singLeading = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singEmHeight = GetPixelsFromDesignUnits(FontTest.FontFamily.GetEmHeight(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singCellAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellAscent(FontTest.Style), FontTest, bmGraphics.DpiY)
         singLineSpacing = GetPixelsFromDesignUnits(FontTest.FontFamily.GetLineSpacing(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singFontAscent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
-        singAdjustY = singLineSpacing - (singLeading + singFontAscent)
+        singCellDescent = GetPixelsFromDesignUnits(FontTest.FontFamily.GetCellDescent(FontTest.Style), FontTest, bmGraphics.DpiY)
+        singAdjustY = singLineSpacing - (singCellAscent + singCellDescent)
 
         Dim transparent As Color = Color.FromArgb(0, 255, 255, 255)
         bmGraphics.Clear(transparent)
@@ -1748,15 +1748,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1790,13 +1790,13 @@ Partial Public Class InteropBitmapRender
                 rectTextBox.X = textLeft - m_boxPadLeft - m_borderSize
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = CInt(stringSize.Width) + m_boxPadLeft + m_boxPadRight + m_borderSize * 2
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             ElseIf m_boxType > 131 Then
                 ' Draw a box across the bottom that spans the screen
                 rectTextBox.X = 0
                 rectTextBox.Y = CInt(boxTop) - m_boxPadTop
                 rectTextBox.Width = bmpWidth
-                rectTextBox.Height = CInt(singDescent) + m_boxPadTop + m_boxPadBottom
+                rectTextBox.Height = CInt(singEmHeight) + m_boxPadTop + m_boxPadBottom
             End If
             If m_xOffset3D <> 0 Then
                 rectTextBox.X = 0
@@ -1809,7 +1809,7 @@ Partial Public Class InteropBitmapRender
                 End If
             End If
             rctBounds(intRow) = rectTextBox
-            Dim fontItalicized As Boolean = False
+            Dim boolUnderlineOn As Boolean = False
             Dim fontText As String = ""
             Dim leftCentreAlignment As Single = 0
             If m_borderSize > 0 Then
@@ -1819,7 +1819,7 @@ Partial Public Class InteropBitmapRender
                 sf.FormatFlags = StringFormatFlags.FitBlackBox
                 Dim path As New GraphicsPath
                 path.AddString(rowsOfText(intRow), FontTest.FontFamily, CInt(effectiveFontStyle), FontSize, New Point(textLeft + m_shadowX, intTop + m_shadowY), sf)
-                Dim pnShadow As New Pen(shadowBrushBase, CInt(m_borderSize * 2))
+                Dim pnShadow As New Pen(shadowBrushBase, m_borderSize * 2)
                 pnShadow.LineJoin = m_borderShape
                 bmGraphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
                 bmGraphics.PixelOffsetMode = m_pixelOffsetMode
@@ -1855,15 +1855,15 @@ Partial Public Class InteropBitmapRender
             effectiveLines = MAX_LINES - rowsOfText.Length
             If effectiveLines <= 0 Then effectiveLines = 1
 
-            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singDescent) - m_rowSpacing)) / effectiveLines
-            boxTop = singBaseline - (singDescent * rowsOfText.Length) + (singDescent * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
+            linesSpacing = (singBaseline - singCeiling - ((rowsOfText.Length * singEmHeight) - m_rowSpacing)) / effectiveLines
+            boxTop = singBaseline - (singEmHeight * rowsOfText.Length) + (singEmHeight * intRow) - (rowNumber * linesSpacing) - m_rowSpacing * (rowsOfText.Length - 1 - intRow)
             If boolFadeStop AndAlso intRow = 0 Then
                 boxTop = singCeiling
             End If
             If boxTop < singCeiling Then
                 boxTop = singCeiling
             End If
-            singTextOffsetY = singDescent - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
+            singTextOffsetY = singEmHeight - FontTest.Height + singAdjustY + m_ascentAdjust - m_borderSize
             intTop = CInt(boxTop + singTextOffsetY)
             If m_alignment = 0 Then
                 textLeft = singMarginLeft
@@ -1880,7 +1880,7 @@ Partial Public Class InteropBitmapRender
 
             ' Do a 3D effect shift of a + or - 1
             textLeft = textLeft + m_xOffset3D
-            Dim fontItalicized As Boolean = False
+            Dim boolUnderlineOn As Boolean = False
             Dim characterString As String = ""
             Dim characterWidth As Single = 0
             textBrush.Color = m_fontColor
@@ -1948,9 +1948,7 @@ Partial Public Class InteropBitmapRender
         Dim sfStringFormat As StringFormat
         sfStringFormat = StringFormat.GenericTypographic
         sfStringFormat.FormatFlags = StringFormatFlags.FitBlackBox Or StringFormatFlags.MeasureTrailingSpaces Or StringFormatFlags.LineLimit Or StringFormatFlags.NoClip
-        Dim szeString As New SizeF
-        szeString = g.MeasureString(szText, f, Integer.MaxValue, sfStringFormat)
-        MeasureString = szeString
+        Return g.MeasureString(szText, f, Integer.MaxValue, sfStringFormat)
     End Function
     Private Function GetTextBounds(ByVal rects() As Rectangle) As Rectangle
         Dim idx As Integer
@@ -1976,9 +1974,9 @@ Partial Public Class InteropBitmapRender
 
     Private Function GetStringSizeF(ByVal chars() As Char, ByVal g As Graphics, ByVal fontBase As Font, ByVal fontItalic As Font, ByVal fontNormal As Font) As SizeF
         Dim ItalicsOn As Boolean = False
-        Dim termString As SizeF
+        Dim totalSize As SizeF
         Dim textString As String = ""
-        If chars.Length = 0 Then Return termString
+        If chars.Length = 0 Then Return totalSize
 
         Dim x As Integer = 0
         For x = 0 To chars.Length - 1
@@ -1993,10 +1991,10 @@ Partial Public Class InteropBitmapRender
             Else
                 textString = CStr(chars(x))
             End If
-            termString.Width = termString.Width + MeasureString(textString, g, fontBase).Width
+            totalSize.Width = totalSize.Width + MeasureString(textString, g, fontBase).Width
         Next
-        termString.Height = MeasureString(chars(0), g, fontBase).Height
-        Return termString
+        totalSize.Height = MeasureString(chars(0), g, fontBase).Height
+        Return totalSize
     End Function
 
     Private Function GetPixelsFromPoints(ByVal points As Single, ByVal dpi As Single) As Single

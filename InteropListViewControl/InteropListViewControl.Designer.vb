@@ -22,8 +22,8 @@ Partial Class InteropListViewControl
         Me.lv = New System.Windows.Forms.ListView
         Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
-        Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.Panel1.SuspendLayout()
+        Me.BorderPanel = New System.Windows.Forms.Panel()
+        Me.BorderPanel.SuspendLayout()
         Me.SuspendLayout()
         '
         'lv
@@ -62,31 +62,31 @@ Partial Class InteropListViewControl
         Me.ColumnHeader2.Text = ""
         Me.ColumnHeader2.Width = 190
         '
-        'Panel1
+        'BorderPanel
         '
-        Me.Panel1.BackColor = System.Drawing.Color.LightGray
-        Me.Panel1.Controls.Add(Me.lv)
-        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Panel1.Location = New System.Drawing.Point(0, 0)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Padding = New System.Windows.Forms.Padding(1)
-        Me.Panel1.Size = New System.Drawing.Size(527, 332)
-        Me.Panel1.TabIndex = 2
+        Me.BorderPanel.BackColor = System.Drawing.Color.LightGray
+        Me.BorderPanel.Controls.Add(Me.lv)
+        Me.BorderPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.BorderPanel.Location = New System.Drawing.Point(0, 0)
+        Me.BorderPanel.Name = "BorderPanel"
+        Me.BorderPanel.Padding = New System.Windows.Forms.Padding(1)
+        Me.BorderPanel.Size = New System.Drawing.Size(527, 332)
+        Me.BorderPanel.TabIndex = 2
         '
         'InteropListViewControl
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.BorderPanel)
         Me.Name = "InteropListViewControl"
         Me.Size = New System.Drawing.Size(527, 332)
-        Me.Panel1.ResumeLayout(False)
+        Me.BorderPanel.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents lv As System.Windows.Forms.ListView
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents BorderPanel As System.Windows.Forms.Panel
 
 End Class

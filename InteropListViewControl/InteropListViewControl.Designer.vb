@@ -20,8 +20,8 @@ Partial Class InteropListViewControl
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.lv = New System.Windows.Forms.ListView
-        Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
-        Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
+        Me.NumberColumnHeader = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
+        Me.TextColumnHeader = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
         Me.BorderPanel = New System.Windows.Forms.Panel()
         Me.BorderPanel.SuspendLayout()
         Me.SuspendLayout()
@@ -32,7 +32,7 @@ Partial Class InteropListViewControl
         Me.lv.AllowColumnReorder = True
         Me.lv.AllowDrop = True
         Me.lv.BackColor = System.Drawing.SystemColors.Window
-        Me.lv.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2})
+        Me.lv.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.NumberColumnHeader, Me.TextColumnHeader})
         Me.lv.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lv.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lv.ForeColor = System.Drawing.Color.Black
@@ -50,17 +50,17 @@ Partial Class InteropListViewControl
         Me.lv.UseCompatibleStateImageBehavior = False
         Me.lv.View = System.Windows.Forms.View.Details
         '
-        'ColumnHeader1
+        'NumberColumnHeader
         '
-        Me.ColumnHeader1.Tag = "1"
-        Me.ColumnHeader1.Text = ""
-        Me.ColumnHeader1.Width = 190
+        Me.NumberColumnHeader.Tag = "1"
+        Me.NumberColumnHeader.Text = ""
+        Me.NumberColumnHeader.Width = 190
         '
-        'ColumnHeader2
+        'TextColumnHeader
         '
-        Me.ColumnHeader2.Tag = "2"
-        Me.ColumnHeader2.Text = ""
-        Me.ColumnHeader2.Width = 190
+        Me.TextColumnHeader.Tag = "2"
+        Me.TextColumnHeader.Text = ""
+        Me.TextColumnHeader.Width = 190
         '
         'BorderPanel
         '
@@ -85,8 +85,8 @@ Partial Class InteropListViewControl
 
     End Sub
     Friend WithEvents lv As System.Windows.Forms.ListView
-    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents NumberColumnHeader As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TextColumnHeader As System.Windows.Forms.ColumnHeader
     Friend WithEvents BorderPanel As System.Windows.Forms.Panel
 
 End Class

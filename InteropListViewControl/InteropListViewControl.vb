@@ -151,21 +151,17 @@ Partial Public Class InteropListViewControl
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' Listen for operating system messages
 
-        Const LBUTTONDOWN As Integer = &H201
-        Const WM_LBUTTONDOWN As Integer = LBUTTONDOWN
-        Const RBUTTONDOWN As Integer = &H204
-        Const WM_RBUTTONDOWN As Integer = RBUTTONDOWN
+        Const WM_LBUTTONDOWN As Integer = &H201
+        Const WM_RBUTTONDOWN As Integer = &H204
 
         Select Case m.Msg
             Case 7
                 MyBase.OnEnter(New System.EventArgs)
             Case &H210
-                Dim x As IntPtr
-                x = m.WParam
                 ' WParam is compared against the button-down values. Enter is raised only when
                 ' focus is not already inside, so clicks among its own children don't raise it
                 ' again.
-                If x.ToInt32 = WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = WM_RBUTTONDOWN Then
+                If m.WParam.ToInt32 = WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = WM_RBUTTONDOWN Then
                     If Me.ContainsFocus Then
                     Else
                         MyBase.OnEnter(New System.EventArgs)

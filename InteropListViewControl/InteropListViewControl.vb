@@ -239,17 +239,17 @@ Partial Public Class InteropListViewControl
     Public ReadOnly Property SelectedIndexes() As Integer()
         Get
             Try
-                Dim d As ListView.SelectedIndexCollection = lv.SelectedIndices
-                Dim num As Integer
+                Dim selectedIndices As ListView.SelectedIndexCollection = lv.SelectedIndices
+                Dim index As Integer
                 Dim i As Integer = 0
                 ' With no selection Count - 1 is -1, which declares a zero-length array, so
                 ' callers get an empty array rather than Nothing.
-                Dim el(d.Count - 1) As Integer
-                For Each num In d
-                    el(i) = num
+                Dim indexes(selectedIndices.Count - 1) As Integer
+                For Each index In selectedIndices
+                    indexes(i) = index
                     i = i + 1
                 Next
-                SelectedIndexes = el
+                SelectedIndexes = indexes
             Catch ex As Exception
             End Try
         End Get
@@ -471,16 +471,16 @@ Partial Public Class InteropListViewControl
     Public ReadOnly Property Checked() As Integer()
         Get
             Try
-                Dim c As ListView.CheckedIndexCollection = lv.CheckedIndices
-                Dim num As Integer
+                Dim checkedIndices As ListView.CheckedIndexCollection = lv.CheckedIndices
+                Dim index As Integer
                 Dim i As Integer = 0
                 ' An empty check set gives a zero-length array, the same as SelectedIndexes.
-                Dim el(c.Count - 1) As Integer
-                For Each num In c
-                    el(i) = num
+                Dim indexes(checkedIndices.Count - 1) As Integer
+                For Each index In checkedIndices
+                    indexes(i) = index
                     i = i + 1
                 Next
-                Checked = el
+                Checked = indexes
             Catch ex As Exception
             End Try
         End Get
@@ -490,8 +490,7 @@ Partial Public Class InteropListViewControl
     ReadOnly Property CheckedCount() As Integer
         Get
             Try
-                Dim c As ListView.CheckedIndexCollection = lv.CheckedIndices
-                CheckedCount = c.Count
+                CheckedCount = lv.CheckedIndices.Count
             Catch ex As Exception
             End Try
         End Get

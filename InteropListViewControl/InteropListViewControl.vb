@@ -781,7 +781,7 @@ Partial Public Class InteropListViewControl
         ' at None sorts Ascending on its first click. ColumnSortOrder must stay as long as the
         ' column count, or e.Column is out of range.
         ColumnSortOrder(e.Column) += 1
-        If ColumnSortOrder(e.Column) > 2 Then ColumnSortOrder(e.Column) = SortOrder.Ascending
+        If ColumnSortOrder(e.Column) > SortOrder.Descending Then ColumnSortOrder(e.Column) = SortOrder.Ascending
 
         ' Assigning a comparer makes the list reorder by that column and direction.
         lv.ListViewItemSorter = New ListViewItemComparer(e.Column, ColumnSortOrder(e.Column))

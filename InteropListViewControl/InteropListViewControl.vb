@@ -151,21 +151,17 @@ Partial Public Class InteropListViewControl
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' Listen for operating system messages
 
-        Const LBUTTONDOWN As Integer = &H201
-        Const WM_LBUTTONDOWN As Integer = LBUTTONDOWN
-        Const RBUTTONDOWN As Integer = &H204
-        Const WM_RBUTTONDOWN As Integer = RBUTTONDOWN
+        Const WM_LBUTTONDOWN As Integer = &H201
+        Const WM_RBUTTONDOWN As Integer = &H204
 
         Select Case m.Msg
             Case 7
                 MyBase.OnEnter(New System.EventArgs)
             Case &H210
-                Dim x As IntPtr
-                x = m.WParam
                 ' WParam is compared against the button-down values. Enter is raised only when
                 ' focus is not already inside, so clicks among its own children don't raise it
                 ' again.
-                If x.ToInt32 = WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = WM_RBUTTONDOWN Then
+                If m.WParam.ToInt32 = WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = WM_RBUTTONDOWN Then
                     If Me.ContainsFocus Then
                     Else
                         MyBase.OnEnter(New System.EventArgs)
@@ -243,17 +239,17 @@ Partial Public Class InteropListViewControl
     Public ReadOnly Property SelectedIndexes() As Integer()
         Get
             Try
-                Dim d As ListView.SelectedIndexCollection = lv.SelectedIndices
-                Dim num As Integer
+                Dim selectedIndices As ListView.SelectedIndexCollection = lv.SelectedIndices
+                Dim index As Integer
                 Dim i As Integer = 0
                 ' With no selection Count - 1 is -1, which declares a zero-length array, so
                 ' callers get an empty array rather than Nothing.
-                Dim el(d.Count - 1) As Integer
-                For Each num In d
-                    el(i) = num
+                Dim indexes(selectedIndices.Count - 1) As Integer
+                For Each index In selectedIndices
+                    indexes(i) = index
                     i = i + 1
                 Next
-                SelectedIndexes = el
+                SelectedIndexes = indexes
             Catch ex As Exception
             End Try
         End Get
@@ -475,16 +471,16 @@ Partial Public Class InteropListViewControl
     Public ReadOnly Property Checked() As Integer()
         Get
             Try
-                Dim c As ListView.CheckedIndexCollection = lv.CheckedIndices
-                Dim num As Integer
+                Dim checkedIndices As ListView.CheckedIndexCollection = lv.CheckedIndices
+                Dim index As Integer
                 Dim i As Integer = 0
                 ' An empty check set gives a zero-length array, the same as SelectedIndexes.
-                Dim el(c.Count - 1) As Integer
-                For Each num In c
-                    el(i) = num
+                Dim indexes(checkedIndices.Count - 1) As Integer
+                For Each index In checkedIndices
+                    indexes(i) = index
                     i = i + 1
                 Next
-                Checked = el
+                Checked = indexes
             Catch ex As Exception
             End Try
         End Get
@@ -494,8 +490,7 @@ Partial Public Class InteropListViewControl
     ReadOnly Property CheckedCount() As Integer
         Get
             Try
-                Dim c As ListView.CheckedIndexCollection = lv.CheckedIndices
-                CheckedCount = c.Count
+                CheckedCount = lv.CheckedIndices.Count
             Catch ex As Exception
             End Try
         End Get
@@ -786,7 +781,7 @@ Partial Public Class InteropListViewControl
         ' at None sorts Ascending on its first click. ColumnSortOrder must stay as long as the
         ' column count, or e.Column is out of range.
         ColumnSortOrder(e.Column) += 1
-        If ColumnSortOrder(e.Column) > 2 Then ColumnSortOrder(e.Column) = SortOrder.Ascending
+        If ColumnSortOrder(e.Column) > SortOrder.Descending Then ColumnSortOrder(e.Column) = SortOrder.Ascending
 
         ' Assigning a comparer makes the list reorder by that column and direction.
         lv.ListViewItemSorter = New ListViewItemComparer(e.Column, ColumnSortOrder(e.Column))

@@ -127,7 +127,7 @@ Partial Public Class InteropToolStripControl
         id = cmFiles.Items.IndexOf(e.ClickedItem)
 
         ToolStripMain.Capture = False
-        RaiseEvent OpenDropDownClicked(CStr(e.ClickedItem.Name), CInt(id))
+        RaiseEvent OpenDropDownClicked(e.ClickedItem.Name, id)
     End Sub
 
     Private Sub FileImport_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileImport.ButtonClick
@@ -137,7 +137,7 @@ Partial Public Class InteropToolStripControl
 
     Private Sub FileImport_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmImport.ItemClicked, FileImport.DropDownItemClicked
 
-        RaiseEvent ImportDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent ImportDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub FileExport_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileExport.ButtonClick
@@ -149,7 +149,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileExport_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmExport.ItemClicked, FileExport.DropDownItemClicked
-        RaiseEvent ExportDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent ExportDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub FileBackups_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileBackups.ButtonClick
@@ -158,7 +158,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileBackups_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmBackups.ItemClicked
-        RaiseEvent BackupDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent BackupDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub ProfileButton_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProfileButton.ButtonClick
@@ -167,12 +167,12 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub ProfileButton_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmProfile.ItemClicked, ProfileButton.DropDownItemClicked
-        RaiseEvent ProfileDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent ProfileDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub DisplaySettings_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmDisplay.ItemClicked, DisplaySettings.DropDownItemClicked
         ToolStripMain.Capture = False
-        RaiseEvent DisplaySettingsDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent DisplaySettingsDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub TargetVideoFormatItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
@@ -202,13 +202,13 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub VideoAspectRatio__DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
-        RaiseEvent AspectDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent AspectDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub VideoFormat_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoFormat.DropDownItemClicked
         ToolStripMain.Capture = False
         ' Unlike the other drop-downs, this reports the item's Text rather than its Name.
-        RaiseEvent VideoFormatDropDownClicked(CStr(e.ClickedItem.Text))
+        RaiseEvent VideoFormatDropDownClicked(e.ClickedItem.Text)
     End Sub
 
     ''' <summary>

@@ -201,7 +201,7 @@ Partial Public Class InteropToolStripControl
         RaiseEvent FileCleanClicked()
     End Sub
 
-    Private Sub VideoAspectRatio__DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
+    Private Sub VideoAspectRatio_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
         RaiseEvent AspectDropDownClicked(e.ClickedItem.Name)
     End Sub
 
@@ -215,7 +215,7 @@ Partial Public Class InteropToolStripControl
     ''' Runs when the Update button is clicked. The download blocks until done, and
     ''' UpdateButtonClicked is raised only when the user presses OK.
     ''' </summary>
-    Private Sub Update_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Update.Click
+    Private Sub Update_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Update.Click
         Dim strChanges As String
 
         ToolStripMain.Capture = False
@@ -226,7 +226,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
 
-    Private Sub DisplaySettings_ButtonClick_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
+    Private Sub DisplaySettings_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
         RaiseEvent DisplaySettingsClicked()
     End Sub
 

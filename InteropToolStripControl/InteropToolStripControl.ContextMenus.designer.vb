@@ -23,7 +23,7 @@ Partial Class InteropToolStripControl
     Friend WithEvents ChooseChecksToRunToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CheckPunctuation As System.Windows.Forms.ToolStripSplitButton
     Friend WithEvents PunctuationRulesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmToolbar As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents AddOrRemoveButtonsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents DefaultLayoutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

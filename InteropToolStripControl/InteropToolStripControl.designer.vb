@@ -8,7 +8,7 @@ Partial Public Class InteropToolStripControl
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(InteropToolStripControl))
-        Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.cmToolbar = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.AddOrRemoveButtonsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripSeparator()
         Me.DefaultLayoutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -115,7 +115,7 @@ Partial Public Class InteropToolStripControl
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
         Me.Options = New System.Windows.Forms.ToolStripButton()
         Me.aspectNone = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ContextMenuStrip1.SuspendLayout()
+        Me.cmToolbar.SuspendLayout()
         Me.cmClean.SuspendLayout()
         Me.cmBackups.SuspendLayout()
         Me.cmImport.SuspendLayout()
@@ -127,12 +127,12 @@ Partial Public Class InteropToolStripControl
         Me.ToolStripMain.SuspendLayout()
         Me.SuspendLayout()
         '
-        'ContextMenuStrip1
+        'cmToolbar
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddOrRemoveButtonsToolStripMenuItem, Me.ToolStripMenuItem4, Me.DefaultLayoutToolStripMenuItem})
-        Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
-        Me.ContextMenuStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
-        Me.ContextMenuStrip1.Size = New System.Drawing.Size(147, 54)
+        Me.cmToolbar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddOrRemoveButtonsToolStripMenuItem, Me.ToolStripMenuItem4, Me.DefaultLayoutToolStripMenuItem})
+        Me.cmToolbar.Name = "cmToolbar"
+        Me.cmToolbar.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
+        Me.cmToolbar.Size = New System.Drawing.Size(147, 54)
         '
         'AddOrRemoveButtonsToolStripMenuItem
         '
@@ -579,7 +579,7 @@ Partial Public Class InteropToolStripControl
         Me.ToolStripMain.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStripMain.BackgroundImage = CType(resources.GetObject("ToolStripMain.BackgroundImage"), System.Drawing.Image)
         Me.ToolStripMain.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
-        Me.ToolStripMain.ContextMenuStrip = Me.ContextMenuStrip1
+        Me.ToolStripMain.ContextMenuStrip = Me.cmToolbar
         Me.ToolStripMain.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ToolStripMain.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.ToolStripMain.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
@@ -935,7 +935,7 @@ Partial Public Class InteropToolStripControl
         Me.Controls.Add(Me.ToolStripMain)
         Me.Name = "InteropToolStripControl"
         Me.Size = New System.Drawing.Size(1155, 41)
-        Me.ContextMenuStrip1.ResumeLayout(False)
+        Me.cmToolbar.ResumeLayout(False)
         Me.cmClean.ResumeLayout(False)
         Me.cmBackups.ResumeLayout(False)
         Me.cmImport.ResumeLayout(False)

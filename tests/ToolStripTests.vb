@@ -129,7 +129,7 @@ Public Class ToolStripTests
             Click(Child(Of ToolStripSplitButton)(ctl, "DisplaySettings"), arrow:=True)
             Child(Of ToolStripMenuItem)(ctl, "VideoFormat").ShowDropDown()
             Click(Child(Of ToolStripMenuItem)(ctl, "HD1280X720ToolStripMenuItem"))
-            Child(Of ContextMenuStrip)(ctl, "ContextMenuStrip1").Show(host, Point.Empty)
+            Child(Of ContextMenuStrip)(ctl, "cmToolbar").Show(host, Point.Empty)
             Click(Child(Of ToolStripMenuItem)(ctl, "AddOrRemoveButtonsToolStripMenuItem"))
         End Using
         Assert.Equal({"Button Find", "Open", "Export", "ExportDropDown SubRipToolStripMenuItem",
@@ -177,7 +177,7 @@ Public Class ToolStripTests
             Assert.Equal(saved, Names(strip))
 
             ' "Reset Toolbar" puts back the default order, with Update last.
-            Child(Of ContextMenuStrip)(ctl, "ContextMenuStrip1").Show(host, Point.Empty)
+            Child(Of ContextMenuStrip)(ctl, "cmToolbar").Show(host, Point.Empty)
             Click(Child(Of ToolStripMenuItem)(ctl, "DefaultLayoutToolStripMenuItem"))
             Assert.Equal(1, resets)
             Dim defaults As String() = Names(strip)

@@ -361,7 +361,7 @@ Partial Public Class InteropToolStripControl
 
     Private Sub FileClean_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileClean.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         ' e.X is relative to the item, so a press past ButtonBounds.Width lands on the drop-down
         ' arrow part of the split button.
@@ -371,52 +371,52 @@ Partial Public Class InteropToolStripControl
             point = New Point(FileClean.Bounds.X, FileClean.Bounds.Y)
             ' Bounds is in ToolStripMain client coordinates, so the conversion to screen
             ' coordinates must go through ToolStripMain.
-            point2 = ToolStripMain.PointToScreen(point)
+            screenPoint = ToolStripMain.PointToScreen(point)
             ' The menu opens at the item's left edge, one pixel above the button's bottom edge.
             ' For a button at screen Y 100 with height 25, the menu opens at Y 124.
-            cmClean.Show(point2.X, point2.Y + FileClean.ButtonBounds.Height - 1)
+            cmClean.Show(screenPoint.X, screenPoint.Y + FileClean.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub FileBackups_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileBackups.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > FileBackups.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(FileBackups.Bounds.X, FileBackups.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmBackups.Show(point2.X, point2.Y + FileBackups.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmBackups.Show(screenPoint.X, screenPoint.Y + FileBackups.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub FileImport_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileImport.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > FileImport.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(FileImport.Bounds.X, FileImport.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmImport.Show(point2.X, point2.Y + FileImport.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmImport.Show(screenPoint.X, screenPoint.Y + FileImport.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub FileExport_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileExport.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > FileExport.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(FileExport.Bounds.X, FileExport.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmExport.Show(point2.X, point2.Y + FileExport.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmExport.Show(screenPoint.X, screenPoint.Y + FileExport.ButtonBounds.Height - 1)
 
         End If
     End Sub
@@ -424,56 +424,56 @@ Partial Public Class InteropToolStripControl
 
     Private Sub ProfileButton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ProfileButton.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > ProfileButton.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(ProfileButton.Bounds.X, ProfileButton.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmProfile.Show(point2.X, point2.Y + ProfileButton.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmProfile.Show(screenPoint.X, screenPoint.Y + ProfileButton.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub Checks_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Checks.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > Checks.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(Checks.Bounds.X, Checks.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmChecks.Show(point2.X, point2.Y + Checks.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmChecks.Show(screenPoint.X, screenPoint.Y + Checks.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub CheckPunctuation_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CheckPunctuation.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > CheckPunctuation.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(CheckPunctuation.Bounds.X, CheckPunctuation.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmPunctuation.Show(point2.X, point2.Y + CheckPunctuation.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmPunctuation.Show(screenPoint.X, screenPoint.Y + CheckPunctuation.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub DisplaySettings_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DisplaySettings.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > DisplaySettings.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(DisplaySettings.Bounds.X, DisplaySettings.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmDisplay.Show(point2.X, point2.Y + DisplaySettings.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmDisplay.Show(screenPoint.X, screenPoint.Y + DisplaySettings.ButtonBounds.Height - 1)
 
         End If
     End Sub
@@ -481,14 +481,14 @@ Partial Public Class InteropToolStripControl
 
     Private Sub FileOpen_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileOpen.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > FileOpen.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(FileOpen.Bounds.X, FileOpen.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmFiles.Show(point2.X, point2.Y + FileOpen.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmFiles.Show(screenPoint.X, screenPoint.Y + FileOpen.ButtonBounds.Height - 1)
 
         End If
     End Sub

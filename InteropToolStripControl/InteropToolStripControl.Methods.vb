@@ -120,14 +120,14 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileOpen_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmFiles.ItemClicked
-        Dim id As Integer
+        Dim index As Integer
 
         ' The index is the item's position in cmFiles, which follows the order of AddMenuItem
         ' calls, shifted by any removals.
-        id = cmFiles.Items.IndexOf(e.ClickedItem)
+        index = cmFiles.Items.IndexOf(e.ClickedItem)
 
         ToolStripMain.Capture = False
-        RaiseEvent OpenDropDownClicked(e.ClickedItem.Name, id)
+        RaiseEvent OpenDropDownClicked(e.ClickedItem.Name, index)
     End Sub
 
     Private Sub FileImport_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileImport.ButtonClick
@@ -257,12 +257,12 @@ Partial Public Class InteropToolStripControl
     ''' </summary>
     Public Function GetDisplayFont(ByRef fName As String, ByRef fSize As Single, ByRef fBold As Boolean) As Boolean
         Dim fDialog As New FontDialog
-        Dim DisplayFont As System.Drawing.Font
+        Dim dialogFont As System.Drawing.Font
 
-        DisplayFont = New Font(fName, fSize, FontStyle.Regular)
+        dialogFont = New Font(fName, fSize, FontStyle.Regular)
         fDialog.AllowScriptChange = True
         fDialog.ShowEffects = False
-        fDialog.Font = DisplayFont
+        fDialog.Font = dialogFont
         If (fDialog.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             fName = fDialog.Font.Name
             fSize = fDialog.Font.Size
@@ -271,7 +271,7 @@ Partial Public Class InteropToolStripControl
         Else
             GetDisplayFont = False
         End If
-        DisplayFont.Dispose()
+        dialogFont.Dispose()
         fDialog.Dispose()
     End Function
 
@@ -285,10 +285,10 @@ Partial Public Class InteropToolStripControl
 
     Public Sub SaveLayout()
         Dim indexCount As Integer
-        Dim sources As System.Collections.Specialized.StringCollection
+        Dim itemNames As System.Collections.Specialized.StringCollection
         Dim item As ToolStripItem
 
-        sources = New System.Collections.Specialized.StringCollection
+        itemNames = New System.Collections.Specialized.StringCollection
 
         Try
             If My.Settings.ToolbarItems.ToString() = String.Empty Then My.Settings.ToolbarItems.Clear()
@@ -298,12 +298,12 @@ Partial Public Class InteropToolStripControl
         ' Gotta store the arrangement, and I don't want to do this in the form.
         For indexCount = 0 To Me.ToolStripMain.Items.Count - 1
             item = ToolStripMain.Items.Item(indexCount)
-            sources.Add(item.Name)
+            itemNames.Add(item.Name)
         Next
 
         ' This replaces the whole stored list with the current order of item names. Only names are
         ' kept, not visibility or alignment.
-        My.Settings.ToolbarItems = sources
+        My.Settings.ToolbarItems = itemNames
         My.Settings.Save()
     End Sub
 
@@ -512,9 +512,9 @@ Partial Public Class InteropToolStripControl
         Dim onlineMinorVersion As Int32 = 0
         Dim onlineRevisionNumber As Int32 = 0
         Dim strNewFileName As String
-        Dim offset As Integer
+        Dim dataLength As Integer
         Dim bytesRead As Integer
-        Dim originVer As String = My.Settings.UpdateServer & "version.txt"
+        Dim fileAddress As String = My.Settings.UpdateServer & "version.txt"
         Dim s As IO.Stream
         Dim FileSize As Long
         Dim data() As Byte
@@ -523,7 +523,7 @@ Partial Public Class InteropToolStripControl
         ' This sets TLS 1.2 for every later request in the process, not just this one.
         System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
         Try
-            Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(originVer)
+            Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(fileAddress)
             Dim response As System.Net.HttpWebResponse = req.GetResponse()
             s = response.GetResponseStream()
             FileSize = response.ContentLength
@@ -552,7 +552,7 @@ Partial Public Class InteropToolStripControl
             Return False
         End Try
         data = received.ToArray()
-        offset = data.Length
+        dataLength = data.Length
 
         Try
             ' GetTempPath already ends with a separator, so the path has a doubled backslash,
@@ -560,7 +560,7 @@ Partial Public Class InteropToolStripControl
             strNewFileName = System.IO.Path.GetTempPath & "\" & "version.txt"
 
             writeStream = New IO.FileStream(strNewFileName, IO.FileMode.Create, IO.FileAccess.Write)
-            writeStream.Write(data, 0, offset)
+            writeStream.Write(data, 0, dataLength)
             s.Close()
             writeStream.Close()
         Catch ex As Exception
@@ -593,9 +593,9 @@ Partial Public Class InteropToolStripControl
     Public Function GetWebChangesFile() As String
 
         Dim strNewFileName As String
-        Dim offset As Integer
+        Dim dataLength As Integer
         Dim bytesRead As Integer
-        Dim originVer As String = My.Settings.UpdateServer & "changes.txt"
+        Dim fileAddress As String = My.Settings.UpdateServer & "changes.txt"
         Dim s As IO.Stream
         Dim FileSize As Long
         Dim data() As Byte
@@ -604,7 +604,7 @@ Partial Public Class InteropToolStripControl
 
         System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
         Try
-            Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(originVer)
+            Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(fileAddress)
             Dim response As System.Net.HttpWebResponse = req.GetResponse()
             s = response.GetResponseStream()
             FileSize = response.ContentLength
@@ -631,13 +631,13 @@ Partial Public Class InteropToolStripControl
             Return Nothing
         End Try
         data = received.ToArray()
-        offset = data.Length
+        dataLength = data.Length
 
         Try
             strNewFileName = System.IO.Path.GetTempPath & "\" & "changes.txt"
 
             writeStream = New IO.FileStream(strNewFileName, IO.FileMode.Create, IO.FileAccess.Write)
-            writeStream.Write(data, 0, offset)
+            writeStream.Write(data, 0, dataLength)
             s.Close()
             writeStream.Close()
         Catch ex As Exception

@@ -120,14 +120,14 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileOpen_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmFiles.ItemClicked
-        Dim id As Integer
+        Dim index As Integer
 
         ' The index is the item's position in cmFiles, which follows the order of AddMenuItem
         ' calls, shifted by any removals.
-        id = cmFiles.Items.IndexOf(e.ClickedItem)
+        index = cmFiles.Items.IndexOf(e.ClickedItem)
 
         ToolStripMain.Capture = False
-        RaiseEvent OpenDropDownClicked(CStr(e.ClickedItem.Name), CInt(id))
+        RaiseEvent OpenDropDownClicked(e.ClickedItem.Name, index)
     End Sub
 
     Private Sub FileImport_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileImport.ButtonClick
@@ -137,7 +137,7 @@ Partial Public Class InteropToolStripControl
 
     Private Sub FileImport_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmImport.ItemClicked, FileImport.DropDownItemClicked
 
-        RaiseEvent ImportDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent ImportDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub FileExport_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileExport.ButtonClick
@@ -149,7 +149,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileExport_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmExport.ItemClicked, FileExport.DropDownItemClicked
-        RaiseEvent ExportDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent ExportDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub FileBackups_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileBackups.ButtonClick
@@ -158,7 +158,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileBackups_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmBackups.ItemClicked
-        RaiseEvent BackupDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent BackupDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub ProfileButton_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProfileButton.ButtonClick
@@ -167,12 +167,12 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub ProfileButton_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmProfile.ItemClicked, ProfileButton.DropDownItemClicked
-        RaiseEvent ProfileDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent ProfileDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub DisplaySettings_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmDisplay.ItemClicked, DisplaySettings.DropDownItemClicked
         ToolStripMain.Capture = False
-        RaiseEvent DisplaySettingsDropDownClicked(CStr(e.ClickedItem.Name))
+        RaiseEvent DisplaySettingsDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub TargetVideoFormatItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
@@ -201,21 +201,21 @@ Partial Public Class InteropToolStripControl
         RaiseEvent FileCleanClicked()
     End Sub
 
-    Private Sub VideoAspectRatio__DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
-        RaiseEvent AspectDropDownClicked(CStr(e.ClickedItem.Name))
+    Private Sub VideoAspectRatio_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
+        RaiseEvent AspectDropDownClicked(e.ClickedItem.Name)
     End Sub
 
     Private Sub VideoFormat_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoFormat.DropDownItemClicked
         ToolStripMain.Capture = False
         ' Unlike the other drop-downs, this reports the item's Text rather than its Name.
-        RaiseEvent VideoFormatDropDownClicked(CStr(e.ClickedItem.Text))
+        RaiseEvent VideoFormatDropDownClicked(e.ClickedItem.Text)
     End Sub
 
     ''' <summary>
     ''' Runs when the Update button is clicked. The download blocks until done, and
     ''' UpdateButtonClicked is raised only when the user presses OK.
     ''' </summary>
-    Private Sub Update_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Update.Click
+    Private Sub Update_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Update.Click
         Dim strChanges As String
 
         ToolStripMain.Capture = False
@@ -226,7 +226,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
 
-    Private Sub DisplaySettings_ButtonClick_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
+    Private Sub DisplaySettings_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
         RaiseEvent DisplaySettingsClicked()
     End Sub
 
@@ -257,12 +257,12 @@ Partial Public Class InteropToolStripControl
     ''' </summary>
     Public Function GetDisplayFont(ByRef fName As String, ByRef fSize As Single, ByRef fBold As Boolean) As Boolean
         Dim fDialog As New FontDialog
-        Dim DisplayFont As System.Drawing.Font
+        Dim dialogFont As System.Drawing.Font
 
-        DisplayFont = New Font(fName, fSize, FontStyle.Regular)
+        dialogFont = New Font(fName, fSize, FontStyle.Regular)
         fDialog.AllowScriptChange = True
         fDialog.ShowEffects = False
-        fDialog.Font = DisplayFont
+        fDialog.Font = dialogFont
         If (fDialog.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             fName = fDialog.Font.Name
             fSize = fDialog.Font.Size
@@ -271,7 +271,7 @@ Partial Public Class InteropToolStripControl
         Else
             GetDisplayFont = False
         End If
-        DisplayFont.Dispose()
+        dialogFont.Dispose()
         fDialog.Dispose()
     End Function
 
@@ -285,10 +285,10 @@ Partial Public Class InteropToolStripControl
 
     Public Sub SaveLayout()
         Dim indexCount As Integer
-        Dim sources As System.Collections.Specialized.StringCollection
+        Dim itemNames As System.Collections.Specialized.StringCollection
         Dim item As ToolStripItem
 
-        sources = New System.Collections.Specialized.StringCollection
+        itemNames = New System.Collections.Specialized.StringCollection
 
         Try
             If My.Settings.ToolbarItems.ToString() = String.Empty Then My.Settings.ToolbarItems.Clear()
@@ -298,12 +298,12 @@ Partial Public Class InteropToolStripControl
         ' Gotta store the arrangement, and I don't want to do this in the form.
         For indexCount = 0 To Me.ToolStripMain.Items.Count - 1
             item = ToolStripMain.Items.Item(indexCount)
-            sources.Add(item.Name)
+            itemNames.Add(item.Name)
         Next
 
         ' This replaces the whole stored list with the current order of item names. Only names are
         ' kept, not visibility or alignment.
-        My.Settings.ToolbarItems = sources
+        My.Settings.ToolbarItems = itemNames
         My.Settings.Save()
     End Sub
 
@@ -361,7 +361,7 @@ Partial Public Class InteropToolStripControl
 
     Private Sub FileClean_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileClean.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         ' e.X is relative to the item, so a press past ButtonBounds.Width lands on the drop-down
         ' arrow part of the split button.
@@ -371,52 +371,52 @@ Partial Public Class InteropToolStripControl
             point = New Point(FileClean.Bounds.X, FileClean.Bounds.Y)
             ' Bounds is in ToolStripMain client coordinates, so the conversion to screen
             ' coordinates must go through ToolStripMain.
-            point2 = ToolStripMain.PointToScreen(point)
+            screenPoint = ToolStripMain.PointToScreen(point)
             ' The menu opens at the item's left edge, one pixel above the button's bottom edge.
             ' For a button at screen Y 100 with height 25, the menu opens at Y 124.
-            cmClean.Show(point2.X, point2.Y + FileClean.ButtonBounds.Height - 1)
+            cmClean.Show(screenPoint.X, screenPoint.Y + FileClean.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub FileBackups_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileBackups.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > FileBackups.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(FileBackups.Bounds.X, FileBackups.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmBackups.Show(point2.X, point2.Y + FileBackups.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmBackups.Show(screenPoint.X, screenPoint.Y + FileBackups.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub FileImport_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileImport.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > FileImport.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(FileImport.Bounds.X, FileImport.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmImport.Show(point2.X, point2.Y + FileImport.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmImport.Show(screenPoint.X, screenPoint.Y + FileImport.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub FileExport_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileExport.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > FileExport.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(FileExport.Bounds.X, FileExport.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmExport.Show(point2.X, point2.Y + FileExport.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmExport.Show(screenPoint.X, screenPoint.Y + FileExport.ButtonBounds.Height - 1)
 
         End If
     End Sub
@@ -424,56 +424,56 @@ Partial Public Class InteropToolStripControl
 
     Private Sub ProfileButton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ProfileButton.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > ProfileButton.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(ProfileButton.Bounds.X, ProfileButton.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmProfile.Show(point2.X, point2.Y + ProfileButton.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmProfile.Show(screenPoint.X, screenPoint.Y + ProfileButton.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub Checks_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Checks.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > Checks.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(Checks.Bounds.X, Checks.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmChecks.Show(point2.X, point2.Y + Checks.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmChecks.Show(screenPoint.X, screenPoint.Y + Checks.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub CheckPunctuation_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CheckPunctuation.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > CheckPunctuation.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(CheckPunctuation.Bounds.X, CheckPunctuation.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmPunctuation.Show(point2.X, point2.Y + CheckPunctuation.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmPunctuation.Show(screenPoint.X, screenPoint.Y + CheckPunctuation.ButtonBounds.Height - 1)
 
         End If
     End Sub
 
     Private Sub DisplaySettings_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DisplaySettings.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > DisplaySettings.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(DisplaySettings.Bounds.X, DisplaySettings.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmDisplay.Show(point2.X, point2.Y + DisplaySettings.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmDisplay.Show(screenPoint.X, screenPoint.Y + DisplaySettings.ButtonBounds.Height - 1)
 
         End If
     End Sub
@@ -481,14 +481,14 @@ Partial Public Class InteropToolStripControl
 
     Private Sub FileOpen_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileOpen.MouseDown
         Dim point As Point
-        Dim point2 As Point
+        Dim screenPoint As Point
 
         If e.X > FileOpen.ButtonBounds.Width Then
 
             'Do Drop down button here
             point = New Point(FileOpen.Bounds.X, FileOpen.Bounds.Y)
-            point2 = ToolStripMain.PointToScreen(point)
-            cmFiles.Show(point2.X, point2.Y + FileOpen.ButtonBounds.Height - 1)
+            screenPoint = ToolStripMain.PointToScreen(point)
+            cmFiles.Show(screenPoint.X, screenPoint.Y + FileOpen.ButtonBounds.Height - 1)
 
         End If
     End Sub
@@ -512,9 +512,9 @@ Partial Public Class InteropToolStripControl
         Dim onlineMinorVersion As Int32 = 0
         Dim onlineRevisionNumber As Int32 = 0
         Dim strNewFileName As String
-        Dim offset As Integer
+        Dim dataLength As Integer
         Dim bytesRead As Integer
-        Dim originVer As String = My.Settings.UpdateServer & "version.txt"
+        Dim fileAddress As String = My.Settings.UpdateServer & "version.txt"
         Dim s As IO.Stream
         Dim FileSize As Long
         Dim data() As Byte
@@ -523,7 +523,7 @@ Partial Public Class InteropToolStripControl
         ' This sets TLS 1.2 for every later request in the process, not just this one.
         System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
         Try
-            Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(originVer)
+            Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(fileAddress)
             Dim response As System.Net.HttpWebResponse = req.GetResponse()
             s = response.GetResponseStream()
             FileSize = response.ContentLength
@@ -552,7 +552,7 @@ Partial Public Class InteropToolStripControl
             Return False
         End Try
         data = received.ToArray()
-        offset = data.Length
+        dataLength = data.Length
 
         Try
             ' GetTempPath already ends with a separator, so the path has a doubled backslash,
@@ -560,7 +560,7 @@ Partial Public Class InteropToolStripControl
             strNewFileName = System.IO.Path.GetTempPath & "\" & "version.txt"
 
             writeStream = New IO.FileStream(strNewFileName, IO.FileMode.Create, IO.FileAccess.Write)
-            writeStream.Write(data, 0, offset)
+            writeStream.Write(data, 0, dataLength)
             s.Close()
             writeStream.Close()
         Catch ex As Exception
@@ -593,9 +593,9 @@ Partial Public Class InteropToolStripControl
     Public Function GetWebChangesFile() As String
 
         Dim strNewFileName As String
-        Dim offset As Integer
+        Dim dataLength As Integer
         Dim bytesRead As Integer
-        Dim originVer As String = My.Settings.UpdateServer & "changes.txt"
+        Dim fileAddress As String = My.Settings.UpdateServer & "changes.txt"
         Dim s As IO.Stream
         Dim FileSize As Long
         Dim data() As Byte
@@ -604,7 +604,7 @@ Partial Public Class InteropToolStripControl
 
         System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
         Try
-            Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(originVer)
+            Dim req As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(fileAddress)
             Dim response As System.Net.HttpWebResponse = req.GetResponse()
             s = response.GetResponseStream()
             FileSize = response.ContentLength
@@ -631,13 +631,13 @@ Partial Public Class InteropToolStripControl
             Return Nothing
         End Try
         data = received.ToArray()
-        offset = data.Length
+        dataLength = data.Length
 
         Try
             strNewFileName = System.IO.Path.GetTempPath & "\" & "changes.txt"
 
             writeStream = New IO.FileStream(strNewFileName, IO.FileMode.Create, IO.FileAccess.Write)
-            writeStream.Write(data, 0, offset)
+            writeStream.Write(data, 0, dataLength)
             s.Close()
             writeStream.Close()
         Catch ex As Exception

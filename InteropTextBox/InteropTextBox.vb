@@ -1044,7 +1044,7 @@ Public Class InteropTextBox
         GetKeyboardState(keyboardState)
 
         Dim virtualKey As UInteger = CType(key, UInteger)
-        Dim scanCode As UInteger = MapVirtualKey(virtualKey, 0)
+        Dim scanCode As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_VSC)
         Dim keyBuffer As New StringBuilder(2)
 
         Dim result As Integer = ToUnicode(virtualKey, scanCode, _
@@ -1057,11 +1057,11 @@ Public Class InteropTextBox
             Case 0
                 Return Nothing
             Case 1
-                ch = CType(keyBuffer(0), Char)
+                ch = keyBuffer(0)
                 Exit Select
             ' When a key produces more than one character, only the first is returned.
             Case Else
-                ch = CType(keyBuffer(0), Char)
+                ch = keyBuffer(0)
                 Exit Select
         End Select
         Return ch

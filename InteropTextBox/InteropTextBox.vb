@@ -278,7 +278,7 @@ Public Class InteropTextBox
     ''' Set after a dead key so the key that completes it skips the ToUnicodeEx translation
     ''' below. Cleared by the first keystroke without Shift.
     ''' </summary>
-    Dim preventKeyUpModifier As Boolean
+    Dim deadKeyPending As Boolean
     Private Sub TextBox1_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox1.KeyDown
         ' While autocomplete is active every step below is skipped: F5, the dash start, the
         ' Ctrl shortcuts, the Enter limit, the KeyDown event and character translation.
@@ -349,29 +349,29 @@ Public Class InteropTextBox
         RaiseEvent KeyDown(CType(e.KeyCode, Int16), sh)
 
         Dim virtualKey As UInteger = CType(e.KeyCode, UInteger)
-        Dim keyChar2 As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_CHAR)
-        Dim keyScanCode As UInteger = keyChar2 And &H80000000
+        Dim mappedChar As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_CHAR)
+        Dim deadKeyBit As UInteger = mappedChar And &H80000000
 
         If m_enableKeycodeToUnicode Then
             'Check If It's A dead key
-            Dim cCode As String = Convert.ToString(CLng(keyChar2), 2).PadLeft(32, "0"c)
+            Dim bits As String = Convert.ToString(CLng(mappedChar), 2).PadLeft(32, "0"c)
             ' A dead key is not translated; it is left to the native text box.
-            If cCode.StartsWith("1") Then
+            If bits.StartsWith("1") Then
                 e.Handled = True
-                preventKeyUpModifier = True
+                deadKeyPending = True
                 Exit Sub
             End If
 
             ' While Shift is held the flag stays set and the key passes untranslated, so a
             ' shifted character can follow a dead key. The first key without Shift clears the
             ' flag and also passes untranslated.
-            If preventKeyUpModifier AndAlso e.Shift Then
-                preventKeyUpModifier = True
+            If deadKeyPending AndAlso e.Shift Then
+                deadKeyPending = True
 
                 e.Handled = True
                 Exit Sub
-            ElseIf preventKeyUpModifier AndAlso e.Shift = False Then
-                preventKeyUpModifier = False
+            ElseIf deadKeyPending AndAlso e.Shift = False Then
+                deadKeyPending = False
                 Exit Sub
 
             End If

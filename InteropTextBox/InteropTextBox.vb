@@ -341,12 +341,12 @@ Public Class InteropTextBox
             e.SuppressKeyPress = True
         End If
         ' The bits follow the VB6 convention: 1 Shift, 2 Ctrl, 4 Alt. Ctrl+Shift gives 3.
-        Dim sh As Int16 = 0
+        Dim shift As Int16 = 0
 
-        If e.Shift Then sh += 1
-        If e.Control Then sh += 2
-        If e.Alt Then sh += 4
-        RaiseEvent KeyDown(CType(e.KeyCode, Int16), sh)
+        If e.Shift Then shift += 1
+        If e.Control Then shift += 2
+        If e.Alt Then shift += 4
+        RaiseEvent KeyDown(CType(e.KeyCode, Int16), shift)
 
         Dim virtualKey As UInteger = CType(e.KeyCode, UInteger)
         Dim mappedChar As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_CHAR)
@@ -388,8 +388,8 @@ Public Class InteropTextBox
                          Keys.F9, Keys.F10, Keys.F11, Keys.F12
                     Case Keys.Space
                     Case Else
-                        Dim s As String = KeyCodeToUnicode(e.KeyCode)
-                        Select Case s
+                        Dim translated As String = KeyCodeToUnicode(e.KeyCode)
+                        Select Case translated
                             ' An empty result and these punctuation marks are left to the
                             ' native text box, so they still go through its KeyPress path.
                             Case ""
@@ -400,7 +400,7 @@ Public Class InteropTextBox
                                 ' SuppressKeyPress then stops the native box from inserting
                                 ' the character a second time, and no KeyPress event is raised
                                 ' for it.
-                                TextBox1.SelectedText = s
+                                TextBox1.SelectedText = translated
 
                                 RaiseEvent FileChanged()
                                 e.Handled = True
@@ -426,11 +426,11 @@ Public Class InteropTextBox
         End Try
     End Sub
     Private Sub TextBox1_KeyUp(sender As Object, e As KeyEventArgs) Handles TextBox1.KeyUp
-        Dim sh As Int16 = 0
-        If e.Shift Then sh += 1
-        If e.Control Then sh += 2
-        If e.Alt Then sh += 4
-        RaiseEvent KeyUp(CType(e.KeyCode, Int16), sh)
+        Dim shift As Int16 = 0
+        If e.Shift Then shift += 1
+        If e.Control Then shift += 2
+        If e.Alt Then shift += 4
+        RaiseEvent KeyUp(CType(e.KeyCode, Int16), shift)
     End Sub
 
     ''' <summary>

@@ -891,8 +891,8 @@ Public Class InteropTextBox
     ''' where String.Length gives 2. The line break is not counted.
     ''' </summary>
     Public Function CharactersInLineOne() As Integer
-        Dim str As String = GetLine(0)
-        Dim info As New StringInfo(str)
+        Dim line As String = GetLine(0)
+        Dim info As New StringInfo(line)
         Return info.LengthInTextElements
 
     End Function
@@ -901,8 +901,8 @@ Public Class InteropTextBox
     ''' </summary>
     Public Function CharactersInLineTwo() As Integer
         If GetLineCount() > 1 Then
-            Dim str As String = GetLine(1)
-            Dim info As New StringInfo(str)
+            Dim line As String = GetLine(1)
+            Dim info As New StringInfo(line)
             Return info.LengthInTextElements
         Else
             Return 0
@@ -971,10 +971,10 @@ Public Class InteropTextBox
         Dim lstLines As String()
         ' Subtracting one turns the line count into the last index for ReDim. With three lines
         ' the bound is 2 and the array holds three entries.
-        Dim sLineCount As Integer = SendMessage(TextBox1.Handle, EM_GETLINECOUNT, IntPtr.Zero, IntPtr.Zero).ToInt32 - 1
-        ReDim lstLines(sLineCount)
-        For sCurrentLine As Integer = 0 To sLineCount
-            lstLines(sCurrentLine) = GetLine(sCurrentLine)
+        Dim lastLineIndex As Integer = SendMessage(TextBox1.Handle, EM_GETLINECOUNT, IntPtr.Zero, IntPtr.Zero).ToInt32 - 1
+        ReDim lstLines(lastLineIndex)
+        For lineIndex As Integer = 0 To lastLineIndex
+            lstLines(lineIndex) = GetLine(lineIndex)
         Next
         Return lstLines
     End Function

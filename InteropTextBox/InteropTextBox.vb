@@ -225,9 +225,9 @@ Public Class InteropTextBox
         If Me.ContainsFocus Then Exit Sub
         Me.OnLeave(e)
         If Me.CausesValidation Then
-            Dim ex As New System.ComponentModel.CancelEventArgs()
-            Me.OnValidating(ex)
-            If ex.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
+            Dim args As New System.ComponentModel.CancelEventArgs()
+            Me.OnValidating(args)
+            If args.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
                 Me.ActiveControl.Focus()
             Else
                 Me.OnValidated(e)

@@ -225,9 +225,9 @@ Public Class InteropTextBox
         If Me.ContainsFocus Then Exit Sub
         Me.OnLeave(e)
         If Me.CausesValidation Then
-            Dim ex As New System.ComponentModel.CancelEventArgs()
-            Me.OnValidating(ex)
-            If ex.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
+            Dim args As New System.ComponentModel.CancelEventArgs()
+            Me.OnValidating(args)
+            If args.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
                 Me.ActiveControl.Focus()
             Else
                 Me.OnValidated(e)
@@ -278,7 +278,7 @@ Public Class InteropTextBox
     ''' Set after a dead key so the key that completes it skips the ToUnicodeEx translation
     ''' below. Cleared by the first keystroke without Shift.
     ''' </summary>
-    Dim preventKeyUpModifier As Boolean
+    Dim deadKeyPending As Boolean
     Private Sub TextBox1_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox1.KeyDown
         ' While autocomplete is active every step below is skipped: F5, the dash start, the
         ' Ctrl shortcuts, the Enter limit, the KeyDown event and character translation.
@@ -341,37 +341,37 @@ Public Class InteropTextBox
             e.SuppressKeyPress = True
         End If
         ' The bits follow the VB6 convention: 1 Shift, 2 Ctrl, 4 Alt. Ctrl+Shift gives 3.
-        Dim sh As Int16 = 0
+        Dim shift As Int16 = 0
 
-        If e.Shift Then sh += 1
-        If e.Control Then sh += 2
-        If e.Alt Then sh += 4
-        RaiseEvent KeyDown(CType(e.KeyCode, Int16), sh)
+        If e.Shift Then shift += 1
+        If e.Control Then shift += 2
+        If e.Alt Then shift += 4
+        RaiseEvent KeyDown(CType(e.KeyCode, Int16), shift)
 
         Dim virtualKey As UInteger = CType(e.KeyCode, UInteger)
-        Dim keyChar2 As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_CHAR)
-        Dim keyScanCode As UInteger = keyChar2 And &H80000000
+        Dim mappedChar As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_CHAR)
+        Dim deadKeyBit As UInteger = mappedChar And &H80000000
 
         If m_enableKeycodeToUnicode Then
             'Check If It's A dead key
-            Dim cCode As String = Convert.ToString(CLng(keyChar2), 2).PadLeft(32, "0"c)
+            Dim bits As String = Convert.ToString(CLng(mappedChar), 2).PadLeft(32, "0"c)
             ' A dead key is not translated; it is left to the native text box.
-            If cCode.StartsWith("1") Then
+            If bits.StartsWith("1") Then
                 e.Handled = True
-                preventKeyUpModifier = True
+                deadKeyPending = True
                 Exit Sub
             End If
 
             ' While Shift is held the flag stays set and the key passes untranslated, so a
             ' shifted character can follow a dead key. The first key without Shift clears the
             ' flag and also passes untranslated.
-            If preventKeyUpModifier AndAlso e.Shift Then
-                preventKeyUpModifier = True
+            If deadKeyPending AndAlso e.Shift Then
+                deadKeyPending = True
 
                 e.Handled = True
                 Exit Sub
-            ElseIf preventKeyUpModifier AndAlso e.Shift = False Then
-                preventKeyUpModifier = False
+            ElseIf deadKeyPending AndAlso e.Shift = False Then
+                deadKeyPending = False
                 Exit Sub
 
             End If
@@ -388,8 +388,8 @@ Public Class InteropTextBox
                          Keys.F9, Keys.F10, Keys.F11, Keys.F12
                     Case Keys.Space
                     Case Else
-                        Dim s As String = KeyCodeToUnicode(e.KeyCode)
-                        Select Case s
+                        Dim translated As String = KeyCodeToUnicode(e.KeyCode)
+                        Select Case translated
                             ' An empty result and these punctuation marks are left to the
                             ' native text box, so they still go through its KeyPress path.
                             Case ""
@@ -400,7 +400,7 @@ Public Class InteropTextBox
                                 ' SuppressKeyPress then stops the native box from inserting
                                 ' the character a second time, and no KeyPress event is raised
                                 ' for it.
-                                TextBox1.SelectedText = s
+                                TextBox1.SelectedText = translated
 
                                 RaiseEvent FileChanged()
                                 e.Handled = True
@@ -426,11 +426,11 @@ Public Class InteropTextBox
         End Try
     End Sub
     Private Sub TextBox1_KeyUp(sender As Object, e As KeyEventArgs) Handles TextBox1.KeyUp
-        Dim sh As Int16 = 0
-        If e.Shift Then sh += 1
-        If e.Control Then sh += 2
-        If e.Alt Then sh += 4
-        RaiseEvent KeyUp(CType(e.KeyCode, Int16), sh)
+        Dim shift As Int16 = 0
+        If e.Shift Then shift += 1
+        If e.Control Then shift += 2
+        If e.Alt Then shift += 4
+        RaiseEvent KeyUp(CType(e.KeyCode, Int16), shift)
     End Sub
 
     ''' <summary>
@@ -891,8 +891,8 @@ Public Class InteropTextBox
     ''' where String.Length gives 2. The line break is not counted.
     ''' </summary>
     Public Function CharactersInLineOne() As Integer
-        Dim str As String = GetLine(0)
-        Dim info As New StringInfo(str)
+        Dim line As String = GetLine(0)
+        Dim info As New StringInfo(line)
         Return info.LengthInTextElements
 
     End Function
@@ -901,8 +901,8 @@ Public Class InteropTextBox
     ''' </summary>
     Public Function CharactersInLineTwo() As Integer
         If GetLineCount() > 1 Then
-            Dim str As String = GetLine(1)
-            Dim info As New StringInfo(str)
+            Dim line As String = GetLine(1)
+            Dim info As New StringInfo(line)
             Return info.LengthInTextElements
         Else
             Return 0
@@ -971,10 +971,10 @@ Public Class InteropTextBox
         Dim lstLines As String()
         ' Subtracting one turns the line count into the last index for ReDim. With three lines
         ' the bound is 2 and the array holds three entries.
-        Dim sLineCount As Integer = SendMessage(TextBox1.Handle, EM_GETLINECOUNT, IntPtr.Zero, IntPtr.Zero).ToInt32 - 1
-        ReDim lstLines(sLineCount)
-        For sCurrentLine As Integer = 0 To sLineCount
-            lstLines(sCurrentLine) = GetLine(sCurrentLine)
+        Dim lastLineIndex As Integer = SendMessage(TextBox1.Handle, EM_GETLINECOUNT, IntPtr.Zero, IntPtr.Zero).ToInt32 - 1
+        ReDim lstLines(lastLineIndex)
+        For lineIndex As Integer = 0 To lastLineIndex
+            lstLines(lineIndex) = GetLine(lineIndex)
         Next
         Return lstLines
     End Function
@@ -1044,7 +1044,7 @@ Public Class InteropTextBox
         GetKeyboardState(keyboardState)
 
         Dim virtualKey As UInteger = CType(key, UInteger)
-        Dim scanCode As UInteger = MapVirtualKey(virtualKey, 0)
+        Dim scanCode As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_VSC)
         Dim keyBuffer As New StringBuilder(2)
 
         Dim result As Integer = ToUnicode(virtualKey, scanCode, _
@@ -1057,11 +1057,11 @@ Public Class InteropTextBox
             Case 0
                 Return Nothing
             Case 1
-                ch = CType(keyBuffer(0), Char)
+                ch = keyBuffer(0)
                 Exit Select
             ' When a key produces more than one character, only the first is returned.
             Case Else
-                ch = CType(keyBuffer(0), Char)
+                ch = keyBuffer(0)
                 Exit Select
         End Select
         Return ch

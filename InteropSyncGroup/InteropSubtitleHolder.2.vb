@@ -1,4 +1,0 @@
-Partial Public Class InteropSubtitleHolder
-    Inherits System.Windows.Forms.UserControl
-
-End Class

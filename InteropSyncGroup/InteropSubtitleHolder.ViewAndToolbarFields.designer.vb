@@ -19,7 +19,7 @@ Partial Public Class InteropSubtitleHolder
     Friend WithEvents labelTopNext As System.Windows.Forms.Label
     Friend WithEvents labelRightNext As System.Windows.Forms.Label
     Friend WithEvents labelLeftNext As System.Windows.Forms.Label
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents panelInfoNext As System.Windows.Forms.Panel
     Friend WithEvents labelSubNrNext As System.Windows.Forms.Label
     Friend WithEvents labelLinesNext As System.Windows.Forms.Label
     Friend WithEvents labelRowNumberNext As System.Windows.Forms.Label
@@ -46,7 +46,7 @@ Partial Public Class InteropSubtitleHolder
     Friend WithEvents labelBottom As System.Windows.Forms.Label
     Friend WithEvents labelTop As System.Windows.Forms.Label
     Friend WithEvents labelLeft As System.Windows.Forms.Label
-    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents panelInfoCurrent As System.Windows.Forms.Panel
     Friend WithEvents labelSubNr As System.Windows.Forms.Label
     Friend WithEvents labelLines As System.Windows.Forms.Label
     Friend WithEvents labelRowNumber As System.Windows.Forms.Label

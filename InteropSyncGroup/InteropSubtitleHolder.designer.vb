@@ -34,7 +34,7 @@ Partial Class InteropSubtitleHolder
         Me.labelTopNext = New System.Windows.Forms.Label
         Me.labelRightNext = New System.Windows.Forms.Label
         Me.labelLeftNext = New System.Windows.Forms.Label
-        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.panelInfoNext = New System.Windows.Forms.Panel
         Me.mskDurationNext = New System.Windows.Forms.MaskedTextBox
         Me.mskInNext = New System.Windows.Forms.MaskedTextBox
         Me.mskOutNext = New System.Windows.Forms.MaskedTextBox
@@ -82,7 +82,7 @@ Partial Class InteropSubtitleHolder
         Me.labelBottom = New System.Windows.Forms.Label
         Me.labelTop = New System.Windows.Forms.Label
         Me.labelLeft = New System.Windows.Forms.Label
-        Me.Panel4 = New System.Windows.Forms.Panel
+        Me.panelInfoCurrent = New System.Windows.Forms.Panel
         Me.labelSubNr = New System.Windows.Forms.Label
         Me.labelLines = New System.Windows.Forms.Label
         Me.labelRowNumber = New System.Windows.Forms.Label
@@ -167,10 +167,10 @@ Partial Class InteropSubtitleHolder
         Me.UnderlineToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.panelSubtitleLast.SuspendLayout()
         Me.panelInfo.SuspendLayout()
-        Me.Panel1.SuspendLayout()
+        Me.panelInfoNext.SuspendLayout()
         Me.panelSubtitleNext.SuspendLayout()
         Me.ToolStripMain.SuspendLayout()
-        Me.Panel4.SuspendLayout()
+        Me.panelInfoCurrent.SuspendLayout()
         Me.cmColor.SuspendLayout()
         Me.cmRow.SuspendLayout()
         Me.cmOutline.SuspendLayout()
@@ -420,25 +420,25 @@ Partial Class InteropSubtitleHolder
         Me.labelLeftNext.Size = New System.Drawing.Size(1, 154)
         Me.labelLeftNext.TabIndex = 19
         '
-        'Panel1
+        'panelInfoNext
         '
-        Me.Panel1.BackgroundImage = CType(resources.GetObject("Panel1.BackgroundImage"), System.Drawing.Image)
-        Me.Panel1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-        Me.Panel1.Controls.Add(Me.mskDurationNext)
-        Me.Panel1.Controls.Add(Me.mskInNext)
-        Me.Panel1.Controls.Add(Me.mskOutNext)
-        Me.Panel1.Controls.Add(Me.labelSubNrNext)
-        Me.Panel1.Controls.Add(Me.labelLinesNext)
-        Me.Panel1.Controls.Add(Me.labelRowNumberNext)
-        Me.Panel1.Controls.Add(Me.labelOLNext)
-        Me.Panel1.Controls.Add(Me.labelLineOneCharsNext)
-        Me.Panel1.Controls.Add(Me.labelCPSNext)
-        Me.Panel1.Controls.Add(Me.labelLineTwoCharsNext)
-        Me.Panel1.Controls.Add(Me.shpDurationNext)
-        Me.Panel1.Location = New System.Drawing.Point(1, 411)
-        Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(528, 26)
-        Me.Panel1.TabIndex = 18
+        Me.panelInfoNext.BackgroundImage = CType(resources.GetObject("panelInfoNext.BackgroundImage"), System.Drawing.Image)
+        Me.panelInfoNext.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.panelInfoNext.Controls.Add(Me.mskDurationNext)
+        Me.panelInfoNext.Controls.Add(Me.mskInNext)
+        Me.panelInfoNext.Controls.Add(Me.mskOutNext)
+        Me.panelInfoNext.Controls.Add(Me.labelSubNrNext)
+        Me.panelInfoNext.Controls.Add(Me.labelLinesNext)
+        Me.panelInfoNext.Controls.Add(Me.labelRowNumberNext)
+        Me.panelInfoNext.Controls.Add(Me.labelOLNext)
+        Me.panelInfoNext.Controls.Add(Me.labelLineOneCharsNext)
+        Me.panelInfoNext.Controls.Add(Me.labelCPSNext)
+        Me.panelInfoNext.Controls.Add(Me.labelLineTwoCharsNext)
+        Me.panelInfoNext.Controls.Add(Me.shpDurationNext)
+        Me.panelInfoNext.Location = New System.Drawing.Point(1, 411)
+        Me.panelInfoNext.Name = "panelInfoNext"
+        Me.panelInfoNext.Size = New System.Drawing.Size(528, 26)
+        Me.panelInfoNext.TabIndex = 18
         '
         'mskDurationNext
         '
@@ -898,22 +898,22 @@ Partial Class InteropSubtitleHolder
         Me.labelLeft.Size = New System.Drawing.Size(1, 202)
         Me.labelLeft.TabIndex = 26
         '
-        'Panel4
+        'panelInfoCurrent
         '
-        Me.Panel4.BackgroundImage = CType(resources.GetObject("Panel4.BackgroundImage"), System.Drawing.Image)
-        Me.Panel4.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-        Me.Panel4.Controls.Add(Me.labelSubNr)
-        Me.Panel4.Controls.Add(Me.labelLines)
-        Me.Panel4.Controls.Add(Me.labelRowNumber)
-        Me.Panel4.Controls.Add(Me.labelOL)
-        Me.Panel4.Controls.Add(Me.labelLineOneChars)
-        Me.Panel4.Controls.Add(Me.labelCPS)
-        Me.Panel4.Controls.Add(Me.labelLineTwoChars)
-        Me.Panel4.Controls.Add(Me.shpDuration)
-        Me.Panel4.Location = New System.Drawing.Point(1, 193)
-        Me.Panel4.Name = "Panel4"
-        Me.Panel4.Size = New System.Drawing.Size(528, 26)
-        Me.Panel4.TabIndex = 25
+        Me.panelInfoCurrent.BackgroundImage = CType(resources.GetObject("panelInfoCurrent.BackgroundImage"), System.Drawing.Image)
+        Me.panelInfoCurrent.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.panelInfoCurrent.Controls.Add(Me.labelSubNr)
+        Me.panelInfoCurrent.Controls.Add(Me.labelLines)
+        Me.panelInfoCurrent.Controls.Add(Me.labelRowNumber)
+        Me.panelInfoCurrent.Controls.Add(Me.labelOL)
+        Me.panelInfoCurrent.Controls.Add(Me.labelLineOneChars)
+        Me.panelInfoCurrent.Controls.Add(Me.labelCPS)
+        Me.panelInfoCurrent.Controls.Add(Me.labelLineTwoChars)
+        Me.panelInfoCurrent.Controls.Add(Me.shpDuration)
+        Me.panelInfoCurrent.Location = New System.Drawing.Point(1, 193)
+        Me.panelInfoCurrent.Name = "panelInfoCurrent"
+        Me.panelInfoCurrent.Size = New System.Drawing.Size(528, 26)
+        Me.panelInfoCurrent.TabIndex = 25
         '
         'labelSubNr
         '
@@ -1489,14 +1489,14 @@ Partial Class InteropSubtitleHolder
         Me.Controls.Add(Me.labelBottom)
         Me.Controls.Add(Me.labelTop)
         Me.Controls.Add(Me.labelLeft)
-        Me.Controls.Add(Me.Panel4)
+        Me.Controls.Add(Me.panelInfoCurrent)
         Me.Controls.Add(Me.panelSubtitle)
         Me.Controls.Add(Me.ToolStripMain)
         Me.Controls.Add(Me.labelBottomNext)
         Me.Controls.Add(Me.labelTopNext)
         Me.Controls.Add(Me.labelRightNext)
         Me.Controls.Add(Me.labelLeftNext)
-        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.panelInfoNext)
         Me.Controls.Add(Me.panelSubtitleNext)
         Me.Controls.Add(Me.labelBottomLast)
         Me.Controls.Add(Me.labelTopLast)
@@ -1509,13 +1509,13 @@ Partial Class InteropSubtitleHolder
         Me.panelSubtitleLast.ResumeLayout(False)
         Me.panelInfo.ResumeLayout(False)
         Me.panelInfo.PerformLayout()
-        Me.Panel1.ResumeLayout(False)
-        Me.Panel1.PerformLayout()
+        Me.panelInfoNext.ResumeLayout(False)
+        Me.panelInfoNext.PerformLayout()
         Me.panelSubtitleNext.ResumeLayout(False)
         Me.ToolStripMain.ResumeLayout(False)
         Me.ToolStripMain.PerformLayout()
-        Me.Panel4.ResumeLayout(False)
-        Me.Panel4.PerformLayout()
+        Me.panelInfoCurrent.ResumeLayout(False)
+        Me.panelInfoCurrent.PerformLayout()
         Me.cmColor.ResumeLayout(False)
         Me.cmRow.ResumeLayout(False)
         Me.cmOutline.ResumeLayout(False)

@@ -16,7 +16,7 @@ Partial Public Class InteropSubtitleHolder
     ''' Listeners receive the clicked item's Name, so renaming an item in the designer changes the
     ''' string they see. The same holds for the other drop-down handlers.
     ''' </summary>
-    Private sub Italiciser_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) handles cmItalic.ItemClicked
+    Private sub Italicise_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) handles cmItalic.ItemClicked
         RaiseEvent ItalicDropDownClicked(e.ClickedItem.Name)
     End sub
 
@@ -48,7 +48,7 @@ Partial Public Class InteropSubtitleHolder
         RaiseEvent SaveButtonClicked()
     End Sub
 
-    Private Sub btnSaveFile_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) handles cmSave.ItemClicked
+    Private Sub btnSave_DropDownItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) handles cmSave.ItemClicked
         RaiseEvent SaveDropDownClicked(e.ClickedItem.Name)
     End Sub
 
@@ -100,7 +100,7 @@ Partial Public Class InteropSubtitleHolder
         dMenuLocate = ToolStripMain.PointToScreen(dMenuLocate)
         cmColor.Show(dMenuLocate.X, dMenuLocate.Y + Color.Bounds.Height - 1)
     End Sub
-    Private Sub Stripe_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Outline.MouseDown
+    Private Sub Outline_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Outline.MouseDown
         Dim dMenuLocate As New Point(Outline.Bounds.X, Outline.Bounds.Y)
         dMenuLocate = ToolStripMain.PointToScreen(dMenuLocate)
         cmOutline.Show(dMenuLocate.X, dMenuLocate.Y + Outline.Bounds.Height - 1)

@@ -566,9 +566,9 @@ Partial Public Class InteropSubtitleHolder
         ' those bytes are reread in the code page held in m_encoding. Each character becomes
         ' whatever its default-code-page byte means in m_encoding. Characters the default code
         ' page lacks are lost at this first step.
-        Dim unicodeBytes As Byte() = encRead.GetBytes(text)
+        Dim ansiBytes As Byte() = encRead.GetBytes(text)
         encWrite = Encoding.GetEncoding(m_encoding)
-        Return encWrite.GetString(unicodeBytes)
+        Return encWrite.GetString(ansiBytes)
     End Function
 
     Private Function GetCharsetTextFromUnicode(ByVal text As String) As String
@@ -577,9 +577,9 @@ Partial Public Class InteropSubtitleHolder
         Dim encWrite As Encoding
         ' This is the inverse step: the text is turned into bytes in m_encoding and reread in the
         ' default ANSI code page. Characters missing from m_encoding are lost here.
-        Dim unicodeBytes As Byte() = encRead.GetBytes(text)
+        Dim charsetBytes As Byte() = encRead.GetBytes(text)
         encWrite = Encoding.GetEncoding(0)
-        Return encWrite.GetString(unicodeBytes)
+        Return encWrite.GetString(charsetBytes)
     End Function
     
     ''' <summary>
@@ -588,7 +588,7 @@ Partial Public Class InteropSubtitleHolder
     ''' </summary>
     Private Function CharsetToCodepage(ByVal charset As Integer) As Integer
         Select Case charset
-            Case 0
+            Case CHARSET_WESTERN
                 return 1252
             Case CHARSET_JAPANESE
                 return 932
@@ -680,9 +680,7 @@ Partial Public Class InteropSubtitleHolder
             ' One handler serves every language item. The clicked item's caption is passed as both
             ' charset arguments, so renaming a caption changes what the reader receives.
             Dim pacCharset As String = DirectCast (sender,System.Windows.Forms.ToolStripMenuItem).Text
-            Dim lastSubtitleRow = clsPACReader.ReadPACFile (ofdPacFile.FileName, pacCharset, pacCharset)  
-
-            RaiseEvent ImportPACFile(lastSubtitleRow)
+            RaiseEvent ImportPACFile(clsPACReader.ReadPACFile (ofdPacFile.FileName, pacCharset, pacCharset))
              
         End If
     End Sub
@@ -696,18 +694,18 @@ Partial Public Class InteropSubtitleHolder
         If ofdTextFile.ShowDialog = Windows.Forms.DialogResult.OK Then
             
             Dim txtFileContent As String 
-            Dim unicodeEncoding As System.Text.Encoding
+            Dim fileEncoding As System.Text.Encoding
 
             Select Case ofdTextFile.FilterIndex()
                 Case 1
-                    unicodeEncoding = System.Text.Encoding.Unicode
+                    fileEncoding = System.Text.Encoding.Unicode
                 Case 2
-                    unicodeEncoding = System.Text.Encoding.UTF8
+                    fileEncoding = System.Text.Encoding.UTF8
                 Case 3
-                    unicodeEncoding = System.Text.Encoding.Default
+                    fileEncoding = System.Text.Encoding.Default
             End Select
 
-            Using streamReader As New IO.StreamReader(ofdTextFile.FileName, unicodeEncoding)
+            Using streamReader As New IO.StreamReader(ofdTextFile.FileName, fileEncoding)
                 txtFileContent = streamReader.ReadToEnd
             End Using
             txtFileContent = ReplaceSmartQuotes(txtFileContent)
@@ -757,7 +755,7 @@ Partial Public Class InteropSubtitleHolder
 
             Dim aSubtitle As String
             Dim lines() As String
-            Dim tmp() As String
+            Dim cues() As String
             Dim j As Integer
 
             For i As Integer = 0 To txtSRTSubtitles.Length - 1
@@ -765,7 +763,7 @@ Partial Public Class InteropSubtitleHolder
                 lines = aSubtitle.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
                 'Split - returns an array with the first item starting with 0, so first line will be 0, second line will be 1 (SRT files start at 1) 
                 If lines.GetUpperBound(0) > 1 Then
-                    tmp = lines(1).Split(New String() {" --> "}, StringSplitOptions.RemoveEmptyEntries)
+                    cues = lines(1).Split(New String() {" --> "}, StringSplitOptions.RemoveEmptyEntries)
                     index = lines.GetUpperBound(0)
                     For j = 2 To index
                         ' Text lines from the third one on are rejoined with CRLF, with no
@@ -778,8 +776,8 @@ Partial Public Class InteropSubtitleHolder
                     strSub = strSub.Replace("<i>", "<")
                     strSub = strSub.Replace("</i>", ">")
                     'Strip colons
-                    files.m_SubtitleTimeIn(i) = UnformatCues(SubripMSToFrames(tmp(0)))
-                    files.m_SubtitleTimeOut(i) = UnformatCues(SubripMSToFrames(tmp(1)))
+                    files.m_SubtitleTimeIn(i) = UnformatCues(SubripMSToFrames(cues(0)))
+                    files.m_SubtitleTimeOut(i) = UnformatCues(SubripMSToFrames(cues(1)))
                     files.m_SubtitleText(i) = strSub 
                     files.m_SubtitleAlignment(i) = 1 
                     ' strSub is declared outside the loop, so it has to be cleared after each

@@ -42,42 +42,42 @@ Partial Public Class InteropSubtitleHolder
                     szFile = fStream.ReadToEnd
                 End Using
 
-                Dim iFileLines() As String
-                Dim iFileLinesTextOnly() As String
+                Dim fileBlocks() As String
+                Dim blockLines() As String
                 Dim i, j As Integer
 
 
                 ' Each subtitle block starts at a "[", which is consumed by the split. Any text
                 ' before the first "[" becomes a block of its own. For example, "x[a[b" gives
                 ' three blocks: "x", "a" and "b".
-                iFileLines = szFile.Split(New String() {"["}, StringSplitOptions.RemoveEmptyEntries)
+                fileBlocks = szFile.Split(New String() {"["}, StringSplitOptions.RemoveEmptyEntries)
 
                 ' All five arrays are sized to the block count and share the same index, so index
                 ' i is the same subtitle in each.
-                ReDim files.m_SubtitleText(iFileLines.Length - 1)
-                ReDim files.m_SubtitleTimeIn(iFileLines.Length - 1)
-                ReDim files.m_SubtitleTimeOut(iFileLines.Length - 1)
-                ReDim files.m_SubtitleAlignment(iFileLines.Length - 1)
-                ReDim files.m_SubtitleRow(iFileLines.Length - 1)
+                ReDim files.m_SubtitleText(fileBlocks.Length - 1)
+                ReDim files.m_SubtitleTimeIn(fileBlocks.Length - 1)
+                ReDim files.m_SubtitleTimeOut(fileBlocks.Length - 1)
+                ReDim files.m_SubtitleAlignment(fileBlocks.Length - 1)
+                ReDim files.m_SubtitleRow(fileBlocks.Length - 1)
 
-                For i = 0 To iFileLines.Length - 1
+                For i = 0 To fileBlocks.Length - 1
 
-                    iFileLinesTextOnly = iFileLines(i).Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+                    blockLines = fileBlocks(i).Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
 
-                    If iFileLinesTextOnly.Length > 2 Then
+                    If blockLines.Length > 2 Then
 
-                        files.m_SubtitleTimeIn(i) = UnformatCues(iFileLinesTextOnly(1))
-                        files.m_SubtitleTimeOut(i) = UnformatCues(iFileLinesTextOnly(2))
+                        files.m_SubtitleTimeIn(i) = UnformatCues(blockLines(1))
+                        files.m_SubtitleTimeOut(i) = UnformatCues(blockLines(2))
 
                     End If
 
                     ' A block with three or fewer lines leaves its text entry as Nothing.
-                    If iFileLinesTextOnly.Length > 3 Then
-                        For j = 3 To iFileLinesTextOnly.Length - 1
+                    If blockLines.Length > 3 Then
+                        For j = 3 To blockLines.Length - 1
 
-                            iFileLinesTextOnly(j) = ReplaceSmartQuotes(iFileLinesTextOnly(j))
+                            blockLines(j) = ReplaceSmartQuotes(blockLines(j))
                             ' Text lines are joined with vbCrLf, with no break after the last one.
-                            files.m_SubtitleText(i) &= iFileLinesTextOnly(j) & IIf(j <> iFileLinesTextOnly.Length - 1, vbCrLf, "")
+                            files.m_SubtitleText(i) &= blockLines(j) & IIf(j <> blockLines.Length - 1, vbCrLf, "")
 
                         Next
                     End If

@@ -261,28 +261,23 @@ Public Class InteropAudioLevel
     <Security.Permissions.SecurityPermission(Security.Permissions.SecurityAction.LinkDemand, Flags:=Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
     Protected Overrides Sub WndProc(ByRef m As Message)
 
-        Const WM_SETFOCUS As Integer = &H7
-        Const WM_PARENTNOTIFY As Integer = &H210
-        Const WM_DESTROY As Integer = &H2
-        Const WM_LBUTTONDOWN As Integer = &H201
-        Const WM_RBUTTONDOWN As Integer = &H204
         ' Focus arriving through Win32 is turned into Enter, which COM hosts would otherwise not
         ' trigger.
-        If m.Msg = WM_SETFOCUS Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             Dim args As New EventArgs()
             MyBase.OnEnter(args)
         Else
-            If m.Msg = WM_PARENTNOTIFY Then
+            If m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY Then
                 ' A click on a child raises Enter only when focus is not already inside this
                 ' control.
-                If m.WParam.ToInt32() = WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = WM_RBUTTONDOWN Then
+                If m.WParam.ToInt32() = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = ActiveXControlHelpers.WM_RBUTTONDOWN Then
                     If Not Me.ContainsFocus Then
                         Dim args As New EventArgs()
                         MyBase.OnEnter(args)
                     End If
                 End If
             Else
-                If m.Msg = WM_DESTROY Then
+                If m.Msg = ActiveXControlHelpers.WM_DESTROY Then
                     ' The guard keeps a second WM_DESTROY, or one arriving during disposal, from
                     ' disposing again.
                     If Not IsDisposed AndAlso Not Disposing Then

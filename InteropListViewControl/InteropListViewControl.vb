@@ -151,24 +151,21 @@ Partial Public Class InteropListViewControl
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         ' Listen for operating system messages
 
-        Const WM_LBUTTONDOWN As Integer = &H201
-        Const WM_RBUTTONDOWN As Integer = &H204
-
         Select Case m.Msg
-            Case 7
+            Case ActiveXControlHelpers.WM_SETFOCUS
                 MyBase.OnEnter(New System.EventArgs)
-            Case &H210
+            Case ActiveXControlHelpers.WM_PARENTNOTIFY
                 ' WParam is compared against the button-down values. Enter is raised only when
                 ' focus is not already inside, so clicks among its own children don't raise it
                 ' again.
-                If m.WParam.ToInt32 = WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = WM_RBUTTONDOWN Then
+                If m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN Then
                     If Me.ContainsFocus Then
                     Else
                         MyBase.OnEnter(New System.EventArgs)
                     End If
 
                 End If
-            Case &H2
+            Case ActiveXControlHelpers.WM_DESTROY
                 ' This guard keeps Dispose to a single call. The base WndProc still runs after
                 ' every case, so no message is swallowed here.
                 If Not IsDisposed AndAlso Not Disposing Then

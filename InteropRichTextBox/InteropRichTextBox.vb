@@ -156,26 +156,21 @@ Partial Public Class InteropRichTextBox
     Protected Overrides Sub WndProc(ByRef m As Message)
         'When the control is clicked with the left or right mouse button and does not
         'have the focus yet, raise the Enter event.
-        Const WM_SETFOCUS As Integer = 7
-        Const WM_PARENTNOTIFY As Integer = &H210
-        Const WM_LBUTTONDOWN As Integer = &H201
-        Const WM_RBUTTONDOWN As Integer = &H204
-        Const WM_DESTROY As Integer = 2
 
         Select Case m.Msg
-            Case WM_SETFOCUS
+            Case ActiveXControlHelpers.WM_SETFOCUS
                 OnEnter(New EventArgs())
-            Case WM_PARENTNOTIFY
+            Case ActiveXControlHelpers.WM_PARENTNOTIFY
                 ' A mouse press on a child raises Enter only when focus is not already inside this
                 ' control, so one focus entry gives one Enter.
-                If m.WParam.ToInt32() = WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = WM_RBUTTONDOWN Then
+                If m.WParam.ToInt32() = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = ActiveXControlHelpers.WM_RBUTTONDOWN Then
                     If Me.ContainsFocus Then
                         'Do nothing
                     Else
                         Me.OnEnter(New EventArgs())
                     End If
                 End If
-            Case WM_DESTROY
+            Case ActiveXControlHelpers.WM_DESTROY
                 ' The guard keeps Dispose from running again while the control is already being
                 ' disposed.
                 If Not Me.IsDisposed AndAlso Not Me.Disposing Then

@@ -115,19 +115,13 @@ Partial Public Class InteropSubtitleHolder
     <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)> _
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
-        Const WM_SETFOCUS As Integer = &H7
-        Const WM_PARENTNOTIFY As Integer = &H210
-        Const WM_DESTROY As Integer = &H2
-        Const WM_LBUTTONDOWN As Integer = &H201
-        Const WM_RBUTTONDOWN As Integer = &H204
-
         ' Getting focus at the window level counts as entering the control.
-        If m.Msg = WM_SETFOCUS Then
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             Me.OnEnter(New System.EventArgs)
 
-        ElseIf m.Msg = WM_PARENTNOTIFY AndAlso _
-            (m.WParam.ToInt32 = WM_LBUTTONDOWN OrElse _
-             m.WParam.ToInt32 = WM_RBUTTONDOWN) Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY AndAlso _
+            (m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse _
+             m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN) Then
 
             ' A left or right mouse-down on a child window raises Enter only when focus is outside
             ' this control, so clicks between its own children do not raise Enter again.
@@ -135,7 +129,7 @@ Partial Public Class InteropSubtitleHolder
                 Me.OnEnter(New System.EventArgs)
             End If
 
-        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing Then
+        ElseIf m.Msg = ActiveXControlHelpers.WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing Then
             Me.Dispose()
             GC.Collect()
         End If

@@ -197,16 +197,16 @@ Public Class InteropTextBox
 
     <System.Security.Permissions.SecurityPermission(System.Security.Permissions.SecurityAction.LinkDemand, Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
     Protected Overrides Sub WndProc(ByRef m As Message)
-        If m.Msg = 7 Then 'WM_SETFOCUS 7
+        If m.Msg = ActiveXControlHelpers.WM_SETFOCUS Then
             Me.OnEnter(New EventArgs)
-        ElseIf (m.Msg = &H210) AndAlso (m.WParam.ToInt32 = &H201 OrElse m.WParam.ToInt32 = &H204) Then
+        ElseIf (m.Msg = ActiveXControlHelpers.WM_PARENTNOTIFY) AndAlso (m.WParam.ToInt32 = ActiveXControlHelpers.WM_LBUTTONDOWN OrElse m.WParam.ToInt32 = ActiveXControlHelpers.WM_RBUTTONDOWN) Then
             ' Enter is raised only when focus is not already inside, so a click within the
             ' control does not raise it again.
             If Not Me.ContainsFocus Then
                 Me.OnEnter( _
                     New EventArgs)
             End If
-        ElseIf (((m.Msg = 2) AndAlso Not Me.IsDisposed) AndAlso Not Me.Disposing) Then
+        ElseIf (((m.Msg = ActiveXControlHelpers.WM_DESTROY) AndAlso Not Me.IsDisposed) AndAlso Not Me.Disposing) Then
             Me.Dispose()
         End If
         MyBase.WndProc(m)
